@@ -1,0 +1,75 @@
+Imports System.IO
+
+Public Class Meigara
+
+    Private Sub Meigara_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim path As String = IO.Path.Combine(Fdir, "MeiLst.csv")
+        ' Each line of the stock list is "code,name"; the list shows "code　name".
+        Try
+            For Each line As String In File.ReadAllLines(path, System.Text.Encoding.UTF8)
+                Dim f() As String = line.Split(","c)
+                If f.Length >= 2 Then ListBox1.Items.Add(f(0).Trim() & "　" & f(1).Trim())
+            Next
+        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+            MsgBox("銘柄リストを読めません：" & path, MsgBoxStyle.Exclamation)
+        End Try
+        Nmei = ListBox1.Items.Count
+        If Nmei = 0 Then Exit Sub
+        If Napp < 1 Or Napp > Nmei Then Napp = 1
+        ListBox1.SelectedIndex = Napp - 1
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim frm As Object = Nothing
+
+        If ListBox1.SelectedIndex < 0 Then Beep() : Exit Sub
+        Dim item() As String = ListBox1.SelectedItem.ToString().Split(New Char() {"　"c}, 2)
+        If Not LoadKab(IO.Path.Combine(Fdir, item(0) & ".csv")) Then Exit Sub
+        Napp = ListBox1.SelectedIndex + 1
+        Cod = Val(item(0))
+        Mei = item(1)
+
+        Select Case Nsel
+            Case 1 : CalBollin() : frm = New DrwBollin
+        End Select
+        ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
+        frm.Show()
+        Application.DoEvents()
+        frm.MyGraph()
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Reads a price file, one day a line "YYMMDD,open,high,low,close,volume" oldest first, into
+    ''' KabDim days 1 to Nkab, day 0 repeating day 1. A file that cannot be read or holds fewer
+    ''' days than a chart shows is refused with a message, and KabDim is left as it was.
+    ''' </summary>
+    Private Function LoadKab(ByVal path As String) As Boolean
+        Dim days As New List(Of String())
+        Try
+            For Each line As String In File.ReadAllLines(path)
+                If line.Trim() = "" Then Continue For
+                Dim f() As String = line.Split(","c)
+                If f.Length < 6 Then Throw New InvalidDataException(line)
+                days.Add(f)
+            Next
+        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+            MsgBox("株価ファイルを読めません：" & path, MsgBoxStyle.Exclamation)
+            Return False
+        End Try
+        If days.Count < Ndsp Then
+            MsgBox("株価データが" & days.Count & "日分しかありません（" & Ndsp & "日以上必要です）：" & path, MsgBoxStyle.Exclamation)
+            Return False
+        End If
+
+        Nkab = days.Count
+        ReDim Dt(Nkab), St(Nkab), Hi(Nkab), Lo(Nkab), En(Nkab), Dk(Nkab)
+        For k As Integer = 0 To Nkab
+            Dim f() As String = days(Math.Max(k - 1, 0))
+            Dt(k) = Val(f(0)) : St(k) = Val(f(1)) : Hi(k) = Val(f(2))
+            Lo(k) = Val(f(3)) : En(k) = Val(f(4)) : Dk(k) = Val(f(5))
+        Next
+        Return True
+    End Function
+
+End Class

@@ -1,0 +1,17 @@
+Public Class SelBollin
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A box that is not a positive number leaves nothing to draw: beep and stay open.
+        If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
+        Nmav = Val(TextBox1.Text)
+        Haba = Val(TextBox2.Text)
+        Nsel = 1
+        Tit0 = "ボリンジャーバンド"
+        Tit1 = "（" & Nmav & "日，±" & Haba & "σ）"
+        TIT = Tit0 & Tit1
+        Dim frm As New Meigara
+        frm.Show()
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,88 @@
+Imports System.IO
+Imports TechAnal
+
+''' <summary>
+''' Drives the program as a user does: a data folder of its own, a dialog, Meigara and the chart.
+''' </summary>
+Public Module Drive
+
+    ''' <summary>
+    ''' Writes a stock list of one stock, 1001, and its price file of the given days into a new
+    ''' folder, and points MeiLst.Fdir at it. Opens, highs and lows default to the close.
+    ''' </summary>
+    Public Sub WriteStock(ByVal closes() As Single, Optional ByVal highs() As Single = Nothing,
+                          Optional ByVal lows() As Single = Nothing, Optional ByVal opens() As Single = Nothing,
+                          Optional ByVal volumes() As Double = Nothing)
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "TechAnalTest" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(dir, "MeiLst.csv"), "1001,テスト銘柄" & vbLf, System.Text.Encoding.UTF8)
+        Dim lines As New List(Of String)
+        For k = 0 To closes.Length - 1
+            Dim day As Date = New Date(2023, 1, 2).AddDays(k)
+            lines.Add(String.Join(",", day.ToString("yyMMdd"), Pick(opens, closes, k), Pick(highs, closes, k),
+                                  Pick(lows, closes, k), closes(k), If(volumes Is Nothing, 1000, volumes(k))))
+        Next
+        File.WriteAllLines(Path.Combine(dir, "1001.csv"), lines)
+        MeiLst.Fdir = dir
+    End Sub
+
+    Private Function Pick(ByVal given() As Single, ByVal closes() As Single, ByVal k As Integer) As Single
+        Return If(given Is Nothing, closes(k), given(k))
+    End Function
+
+    ''' <summary>Closes start + rate * day for days 1 to n.</summary>
+    Public Function Line(ByVal n As Integer, ByVal start As Single, ByVal rate As Single) As Single()
+        Return Enumerable.Range(1, n).Select(Function(d) start + rate * d).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Shows the dialog, fills its boxes in order, clicks 指定ＯＫ and then Meigara's 指定ＯＫ;
+    ''' returns the chart that opened.
+    ''' </summary>
+    Public Function OpenChart(ByVal dialog As Form, ParamArray values() As String) As Form
+        dialog.Show()
+        For k = 0 To values.Length - 1
+            dialog.Controls("TextBox" & (k + 1)).Text = values(k)
+        Next
+        Click(dialog)
+        Click(Application.OpenForms.OfType(Of Meigara).Single())
+        Return Application.OpenForms.Cast(Of Form).Last()
+    End Function
+
+    Public Sub Click(ByVal form As Form)
+        CType(form.Controls("Button1"), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The text of a chart's box.</summary>
+    Public Function Box(ByVal form As Form, ByVal k As Integer) As String
+        Return form.Controls("TextBox" & k).Text.Trim()
+    End Function
+
+    ''' <summary>
+    ''' Runs the action and returns whether it showed a message box, which is closed.
+    ''' </summary>
+    Public Function ShowsMessage(ByVal action As Action) As Boolean
+        Dim shown As Boolean = False
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                    If f.GetType().Name.Contains("MessageBox") Then shown = True : f.Close()
+                Next
+            End Sub
+        timer.Start()
+        action()
+        timer.Dispose()
+        Return shown
+    End Function
+
+    ''' <summary>Closes every form that a test left open and forgets the chosen stock.</summary>
+    Public Sub CloseAll()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        MeiLst.Napp = 0
+    End Sub
+
+End Module
