@@ -109,7 +109,7 @@ Partial Class DrwDirMov
         Me.Label9.Name = "Label9"
         Me.Label9.Size = New System.Drawing.Size(27, 11)
         Me.Label9.TabIndex = 1583
-        Me.Label9.Text = "ＲＳＩ" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10)
+        Me.Label9.Text = "MDI"
         '
         'TextBox9
         '
@@ -136,7 +136,7 @@ Partial Class DrwDirMov
         Me.Label8.Name = "Label8"
         Me.Label8.Size = New System.Drawing.Size(23, 11)
         Me.Label8.TabIndex = 1580
-        Me.Label8.Text = "ＶＲ"
+        Me.Label8.Text = "PDI"
         '
         'TextBox1
         '

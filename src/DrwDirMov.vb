@@ -771,7 +771,7 @@ Public Class DrwDirMov
             TextBox5.Text = En(n)
             TextBox6.Text = Dk(n)
 
-            If i = 1 Then
+            If n = 1 Then
                 TextBox7.Text = " ------"
             Else
                 TextBox7.Text = En(n) - En(n - 1)

@@ -152,9 +152,9 @@ Public Class DrwKairisen
         Ken = Nkab
         ' Kst reaches 1 only when Nkab >= 150; with fewer days Kst is zero or negative.
         Kst = Ken - Ndsp + 1    'Kst >= 1
-        ' User scrolling stops at Maximum − LargeChange + 1 = Nkab − 10. Minimum = Ndsp keeps Kst
+        ' User scrolling stops at Maximum − LargeChange + 1 = Nkab. Minimum = Ndsp keeps Kst
         ' >= 1 for every scroll position.
-        HScrollBar1.Maximum = Nkab + 9
+        HScrollBar1.Maximum = Nkab + 19
         HScrollBar1.Minimum = Ndsp
         HScrollBar1.LargeChange = 20
         HScrollBar1.SmallChange = 2

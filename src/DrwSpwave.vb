@@ -153,7 +153,7 @@ Public Class DrwSpwave
         '   ↑ sukurooruバーの現在地(個数)
         KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         '   ↑を100(ndsp)にしたときの開始位置(本数)
-        HScrollBar1.Maximum = KabDim.Nkab + 9            '/*現在地*/
+        HScrollBar1.Maximum = KabDim.Nkab + 19           '/*現在地*/
         '  ↑を株式がある日数にしたときのキー数
         HScrollBar1.Minimum = KabDim.Ndsp                 '/*開始位置*/
         '  ↑を1にしたときの開始位置
@@ -1256,6 +1256,13 @@ ENDSUB5:
         ' End stops the whole program at once, without running the forms' closing handlers.
         Beep()
         End
+    End Sub
+#End Region
+
+#Region "Button4_Click"
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        Dim frm As New SelSpwave
+        frm.Show()
     End Sub
 #End Region
 

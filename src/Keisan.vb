@@ -35,4 +35,150 @@ Module Keisan
         Next
     End Sub
 
+    ''' <summary>
+    ''' The N-day exponential mean (alpha 2 / (N + 1)) of a series whose first value stands on day
+    ''' first, seeded with the N-day simple mean on day first + N - 1; -9999 before that day.
+    ''' </summary>
+    Function ExpMean(ByVal a() As Single, ByVal first As Integer, ByVal N As Integer) As Single()
+        Dim e(Nkab) As Single
+        Dim alpha As Double = 2 / (N + 1)
+        Dim seed As Integer = first + N - 1
+        Dim sum As Double = 0
+        For k As Integer = 1 To Nkab
+            If k < first Then e(k) = -9999 : Continue For
+            If k < seed Then sum += a(k) : e(k) = -9999 : Continue For
+            If k = seed Then e(k) = (sum + a(k)) / N : Continue For
+            e(k) = e(k - 1) + alpha * (a(k) - e(k - 1))
+        Next
+        Return e
+    End Function
+
+    ''' <summary>
+    ''' The percent distance of the close from a mean, -9999 where the mean is.
+    ''' </summary>
+    Function Distance(ByVal avg() As Single) As Single()
+        Dim d(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            d(k) = If(avg(k) = -9999, -9999, 100 * (En(k) - avg(k)) / avg(k))
+        Next
+        Return d
+    End Function
+
+    ''' <summary>
+    ''' The SMOV- and LMOV-day means SMAV and MAV and the closes' distances from them, SMKR and MKR.
+    ''' </summary>
+    Sub CalMeans()
+        SMAV = MeanClose(SMOV) : SMKR = Distance(SMAV)
+        MAV = MeanClose(LMOV) : MKR = Distance(MAV)
+    End Sub
+
+    ''' <summary>
+    ''' The turning points of the closes: a new point where the close turns back Rtnt percent
+    ''' from the highest (lowest) close since the last point, on that close's day. Imnx(1) is day 1,
+    ''' Imnx(Ntnt + 1) day Nkab; ind0 is 0 when the first leg rises, 1 when it falls. SP is each
+    ''' day's percent change from the last point before it.
+    ''' </summary>
+    Sub CalTurns()
+        Dim pts As New List(Of Integer) From {0, 1}
+        Dim r As Double = Rtnt / 100
+        Dim hiDay As Integer = 1, loDay As Integer = 1, dir As Integer = 0
+        ind0 = 0
+        For k As Integer = 2 To Nkab
+            If En(k) > En(hiDay) Then hiDay = k
+            If En(k) < En(loDay) Then loDay = k
+            If dir = 0 Then
+                ' The first leg starts once the close has left day 1 by Rtnt percent.
+                If En(k) >= En(1) * (1 + r) Then dir = 1
+                If En(k) <= En(1) * (1 - r) Then dir = -1 : ind0 = 1
+            ElseIf dir = 1 And En(k) <= En(hiDay) * (1 - r) Then
+                pts.Add(hiDay) : loDay = k : dir = -1
+            ElseIf dir = -1 And En(k) >= En(loDay) * (1 + r) Then
+                pts.Add(loDay) : hiDay = k : dir = 1
+            End If
+        Next
+        Ntnt = pts.Count - 1
+        pts.Add(Nkab)
+        Imnx = pts.ToArray()
+        ReDim SP(Nkab)
+        Dim p As Integer = 1
+        For k As Integer = 2 To Nkab
+            If p < Ntnt AndAlso Imnx(p + 1) < k Then p += 1
+            SP(k) = 100 * (En(k) - En(Imnx(p))) / En(Imnx(p))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' エンベロープ: MAV, the Nmav-day mean of the closes; the chart draws the bands from it.
+    ''' </summary>
+    Sub CalEnvelope()
+        MAV = MeanClose(Nmav)
+    End Sub
+
+    ''' <summary>
+    ''' 移動平均乖離率: SMAV, MAV, SMKR, MKR, and Bal = SMKR - MKR.
+    ''' </summary>
+    Sub CalKairisen()
+        CalMeans()
+        ReDim Bal(Nkab)
+        For k As Integer = 1 To Nkab
+            Bal(k) = If(SMKR(k) = -9999 Or MKR(k) = -9999, -9999, SMKR(k) - MKR(k))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ＭＡＣＤ: Mav1 and Mav2, the Nmv1- and Nmv2-day exponential means of the closes, MACD their
+    ''' difference and Sig its Nsig-day exponential mean.
+    ''' </summary>
+    Sub CalMACD()
+        Mav1 = ExpMean(En, 1, Nmv1)
+        Mav2 = ExpMean(En, 1, Nmv2)
+        ReDim MACD(Nkab)
+        For k As Integer = 1 To Nkab
+            MACD(k) = If(Mav1(k) = -9999 Or Mav2(k) = -9999, -9999, Mav1(k) - Mav2(k))
+        Next
+        Sig = ExpMean(MACD, Math.Max(Nmv1, Nmv2), Nsig)
+    End Sub
+
+    ''' <summary>
+    ''' 方向性指数: Pdi and Mdi = 100 * the sums of +DM and -DM over Ndmi days / the sum of the true
+    ''' ranges, from day Ndmi + 1; Adx, the Ndmi-day mean of DX; Adxr, the mean of Adx and Adx Ndmi
+    ''' days before; and the turning points of the closes.
+    ''' </summary>
+    Sub CalDirMov()
+        Dim pdm(Nkab), mdm(Nkab), tr(Nkab), dx(Nkab) As Double
+        ReDim Pdi(Nkab), Mdi(Nkab), Adx(Nkab), Adxr(Nkab)
+        For k As Integer = 2 To Nkab
+            Dim up As Double = Hi(k) - Hi(k - 1), down As Double = Lo(k - 1) - Lo(k)
+            If up > down And up > 0 Then pdm(k) = up
+            If down > up And down > 0 Then mdm(k) = down
+            tr(k) = Math.Max(Hi(k), En(k - 1)) - Math.Min(Lo(k), En(k - 1))
+        Next
+        Dim sp, sm, st As Double
+        For k As Integer = 1 To Nkab
+            sp += pdm(k) : sm += mdm(k) : st += tr(k)
+            If k > Ndmi Then sp -= pdm(k - Ndmi) : sm -= mdm(k - Ndmi) : st -= tr(k - Ndmi)
+            If k <= Ndmi Then Pdi(k) = -9999 : Mdi(k) = -9999 : Continue For
+            ' A range of 0 over the whole period carries the day before on.
+            If st = 0 Then Pdi(k) = Pdi(k - 1) : Mdi(k) = Mdi(k - 1) Else Pdi(k) = 100 * sp / st : Mdi(k) = 100 * sm / st
+            If Pdi(k) = -9999 Then Continue For
+            dx(k) = If(Pdi(k) + Mdi(k) = 0, dx(k - 1), 100 * Math.Abs(Pdi(k) - Mdi(k)) / (Pdi(k) + Mdi(k)))
+        Next
+        Dim sx As Double
+        For k As Integer = 1 To Nkab
+            sx += dx(k)
+            If k > Ndmi Then sx -= dx(k - Ndmi)
+            Adx(k) = If(k < 2 * Ndmi, -9999, sx / Ndmi)
+            Adxr(k) = If(k < 3 * Ndmi, -9999, (Adx(k) + Adx(k - Ndmi)) / 2)
+        Next
+        CalTurns()
+    End Sub
+
+    ''' <summary>
+    ''' ＳＰ波: the means and distances of 移動平均乖離率 and the turning points of the closes.
+    ''' </summary>
+    Sub CalSpwave()
+        CalMeans()
+        CalTurns()
+    End Sub
+
 End Module

@@ -31,6 +31,11 @@ Public Class Meigara
 
         Select Case Nsel
             Case 1 : CalBollin() : frm = New DrwBollin
+            Case 2 : CalEnvelope() : frm = New DrwEnvelope
+            Case 3 : CalKairisen() : frm = New DrwKairisen
+            Case 4 : CalMACD() : frm = New DrwMACD
+            Case 5 : CalDirMov() : frm = New DrwDirMov
+            Case 6 : CalSpwave() : frm = New DrwSpwave
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()

@@ -78,7 +78,8 @@ Module SPWave
 	Public Imnx() As Integer
 	Public Ntnt As Integer
 	Public Tnt As Integer
-	Public Rtnt As Single
+	' The turn of the last ＳＰ波 dialog, 5 % until one is given; 方向性指数 marks its points too.
+	Public Rtnt As Single = 5
 End Module
 ''' <summary>
 ''' Scratch values, titles, the indicator arrays and the parameters of the charts. Nsel is the

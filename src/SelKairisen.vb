@@ -1,0 +1,17 @@
+Public Class SelKairisen
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A box that is not a positive number leaves nothing to draw: beep and stay open.
+        If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
+        SMOV = Val(TextBox1.Text)
+        LMOV = Val(TextBox2.Text)
+        Nsel = 3
+        Tit0 = "移動平均乖離率"
+        Tit1 = "（" & SMOV & "日，" & LMOV & "日）"
+        TIT = Tit0 & Tit1
+        Dim frm As New Meigara
+        frm.Show()
+        Me.Close()
+    End Sub
+
+End Class
