@@ -92,8 +92,8 @@ Public Class DrwIchimoku
         ' Kst falls below 1.
         KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         ' Windows Forms limits values reached by scrolling to Maximum − LargeChange + 1, which
-        ' here is Nkab − 10.
-        HScrollBar1.Maximum = KabDim.Nkab + 9
+        ' here is Nkab.
+        HScrollBar1.Maximum = KabDim.Nkab + 19
         ' A minimum of Ndsp keeps Kst = Ken − Ndsp + 1 at 1 or more.
         HScrollBar1.Minimum = KabDim.Ndsp
         HScrollBar1.LargeChange = 20
@@ -381,15 +381,15 @@ Public Class DrwIchimoku
             ' close, drawn as a blue body, while a close above the open is red. An equal open and
             ' close draws a short cross instead of a body.
             If 始値 < d Then
-                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1.0#, 始値, 3.0#, d - 始値)
+                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1.0!, 始値, 3.0!, d - 始値)
                 g.DrawLine(Pens.Blue, DrwGra.Xs, 高安, DrwGra.Xs, 終値)
             ElseIf (始値 > d) Then
-                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1.0#, d, 3.0#, 始値 - d)
+                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1.0!, d, 3.0!, 始値 - d)
                 g.DrawLine(Pens.Red, DrwGra.Xs, 高安, DrwGra.Xs, 終値)
             Else
                 Try
                     ' An exception here stops drawing all remaining candles.
-                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1.0#, 始値, DrwGra.Xs + 1.0#, 始値) '+
+                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1.0!, 始値, DrwGra.Xs + 1.0!, 始値) '+
                     g.DrawLine(Pens.DarkCyan, DrwGra.Xs, 高安, DrwGra.Xs, 終値) '|
                 Catch ex As Exception
                     Exit For
@@ -411,7 +411,7 @@ Public Class DrwIchimoku
                     Tempor.ind = 1
                     DrwGra.Yw = Tempor.Tnk(DrwGra.Xw) : Call WLDSCR()
                     Try
-                        g.FillRectangle(DrwPen.BrBlu, DrwGra.Xs, DrwGra.Ys, 1.0#, 1.0#)
+                        g.FillRectangle(DrwPen.BrBlu, DrwGra.Xs, DrwGra.Ys, 1.0!, 1.0!)
                         Tempor.t0 = DrwGra.Xs : Tempor.t1 = DrwGra.Ys
 
                     Catch ex As Exception
@@ -438,7 +438,7 @@ Public Class DrwIchimoku
                     Tempor.ind = 1
                     DrwGra.Yw = Tempor.Kjn(DrwGra.Xw) : Call WLDSCR()
                     Try
-                        g.FillRectangle(DrwPen.BrRed, DrwGra.Xs, DrwGra.Ys, 1.0#, 1.0#)
+                        g.FillRectangle(DrwPen.BrRed, DrwGra.Xs, DrwGra.Ys, 1.0!, 1.0!)
                         Tempor.t0 = DrwGra.Xs : Tempor.t1 = DrwGra.Ys
                     Catch ex As Exception
                         Exit For
@@ -464,7 +464,7 @@ Public Class DrwIchimoku
                     Tempor.ind = 1
                     DrwGra.Yw = Tempor.SP1(DrwGra.Xw) : Call WLDSCR()
                     Try
-                        g.FillRectangle(DrwPen.BrBlu, DrwGra.Xs, DrwGra.Ys, 1.0#, 1.0#)
+                        g.FillRectangle(DrwPen.BrBlu, DrwGra.Xs, DrwGra.Ys, 1.0!, 1.0!)
                         Tempor.t0 = DrwGra.Xs : Tempor.t1 = DrwGra.Ys
                     Catch ex As Exception
                         Exit For
@@ -489,7 +489,7 @@ Public Class DrwIchimoku
                     Tempor.ind = 1
                     DrwGra.Yw = Tempor.SP2(DrwGra.Xw) : Call WLDSCR()
                     Try
-                        g.FillRectangle(DrwPen.BrGrn, DrwGra.Xs, DrwGra.Ys, 1.0#, 1.0#)
+                        g.FillRectangle(DrwPen.BrGrn, DrwGra.Xs, DrwGra.Ys, 1.0!, 1.0!)
                         Tempor.t0 = DrwGra.Xs : Tempor.t1 = DrwGra.Ys
                     Catch ex As Exception
                         Exit For
@@ -514,7 +514,7 @@ Public Class DrwIchimoku
                     Tempor.ind = 1
                     DrwGra.Yw = Tempor.TPN(DrwGra.Xw) : Call WLDSCR()
                     Try
-                        g.FillRectangle(DrwPen.BrRed, DrwGra.Xs, DrwGra.Ys, 1.0#, 1.0#)
+                        g.FillRectangle(DrwPen.BrRed, DrwGra.Xs, DrwGra.Ys, 1.0!, 1.0!)
                         Tempor.t0 = DrwGra.Xs : Tempor.t1 = DrwGra.Ys
                     Catch ex As Exception
                         Exit For

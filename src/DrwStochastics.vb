@@ -86,8 +86,8 @@ Public Class DrwStochastics
         ' least Ndsp.
         KabDim.Ken = KabDim.Nkab : KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         ' Minimum Ndsp keeps Kst = Ken - Ndsp + 1 at 1 or more. A user-driven scroll stops at
-        ' Maximum - LargeChange + 1, which is Nkab - 10.
-        HScrollBar1.Maximum = KabDim.Nkab + 9 : HScrollBar1.Minimum = KabDim.Ndsp : HScrollBar1.LargeChange = 20
+        ' Maximum - LargeChange + 1, which is Nkab.
+        HScrollBar1.Maximum = KabDim.Nkab + 19 : HScrollBar1.Minimum = KabDim.Ndsp : HScrollBar1.LargeChange = 20
         HScrollBar1.SmallChange = 2
         HScrollBar1.Value = KabDim.Nkab
 
@@ -134,20 +134,20 @@ Public Class DrwStochastics
     Private Sub MnxGr1()
         DrwAxe.Min = 1000000000.0# : DrwAxe.Max = -1000000000.0#
         For Tempor.i = KabDim.Kst To KabDim.Ken
-            If DrwAxe.Min > Tempor.PCK(Tempor.i) Then DrwAxe.Min = Tempor.PCK(Tempor.i)
-            If DrwAxe.Max < Tempor.PCK(Tempor.i) Then DrwAxe.Max = Tempor.PCK(Tempor.i)
-            If DrwAxe.Min > Tempor.PCD(Tempor.i) Then DrwAxe.Min = Tempor.PCD(Tempor.i)
-            If DrwAxe.Max < Tempor.PCD(Tempor.i) Then DrwAxe.Max = Tempor.PCD(Tempor.i)
+            If Tempor.PCK(Tempor.i) <> -9999 And DrwAxe.Min > Tempor.PCK(Tempor.i) Then DrwAxe.Min = Tempor.PCK(Tempor.i)
+            If Tempor.PCK(Tempor.i) <> -9999 And DrwAxe.Max < Tempor.PCK(Tempor.i) Then DrwAxe.Max = Tempor.PCK(Tempor.i)
+            If Tempor.PCD(Tempor.i) <> -9999 And DrwAxe.Min > Tempor.PCD(Tempor.i) Then DrwAxe.Min = Tempor.PCD(Tempor.i)
+            If Tempor.PCD(Tempor.i) <> -9999 And DrwAxe.Max < Tempor.PCD(Tempor.i) Then DrwAxe.Max = Tempor.PCD(Tempor.i)
         Next Tempor.i
     End Sub
 
     Public Sub MnxGr2()
         DrwAxe.Min = 1000000000.0# : DrwAxe.Max = -1000000000.0#
         For Tempor.i = KabDim.Kst To KabDim.Ken
-            If DrwAxe.Min > Tempor.PCD(Tempor.i) Then DrwAxe.Min = Tempor.PCD(Tempor.i)
-            If DrwAxe.Max < Tempor.PCD(Tempor.i) Then DrwAxe.Max = Tempor.PCD(Tempor.i)
-            If DrwAxe.Min > Tempor.SD(Tempor.i) Then DrwAxe.Min = Tempor.SD(Tempor.i)
-            If DrwAxe.Max < Tempor.SD(Tempor.i) Then DrwAxe.Max = Tempor.SD(Tempor.i)
+            If Tempor.PCD(Tempor.i) <> -9999 And DrwAxe.Min > Tempor.PCD(Tempor.i) Then DrwAxe.Min = Tempor.PCD(Tempor.i)
+            If Tempor.PCD(Tempor.i) <> -9999 And DrwAxe.Max < Tempor.PCD(Tempor.i) Then DrwAxe.Max = Tempor.PCD(Tempor.i)
+            If Tempor.SD(Tempor.i) <> -9999 And DrwAxe.Min > Tempor.SD(Tempor.i) Then DrwAxe.Min = Tempor.SD(Tempor.i)
+            If Tempor.SD(Tempor.i) <> -9999 And DrwAxe.Max < Tempor.SD(Tempor.i) Then DrwAxe.Max = Tempor.SD(Tempor.i)
         Next Tempor.i
     End Sub
 
@@ -282,14 +282,14 @@ Public Class DrwStochastics
             ' in blue. A rising day is red, and an unchanged day gets a flat DarkCyan tick. Bodies
             ' are 3 pixels wide, centred on Xs.
             If y0 < y1 Then
-                g.FillRectangle(System.Drawing.Brushes.Blue, DrwGra.Xs - 1.0#, y0, 3.0#, y1 - y0)
+                g.FillRectangle(System.Drawing.Brushes.Blue, DrwGra.Xs - 1.0!, y0, 3.0!, y1 - y0)
                 g.DrawLine(System.Drawing.Pens.Blue, DrwGra.Xs, y2, DrwGra.Xs, y3)
             ElseIf y0 > y1 Then
-                g.FillRectangle(System.Drawing.Brushes.Red, DrwGra.Xs - 1.0#, y1, 3.0#, y0 - y1)
+                g.FillRectangle(System.Drawing.Brushes.Red, DrwGra.Xs - 1.0!, y1, 3.0!, y0 - y1)
                 g.DrawLine(System.Drawing.Pens.Red, DrwGra.Xs, y2, DrwGra.Xs, y3)
             Else
                 Try
-                    g.DrawLine(System.Drawing.Pens.DarkCyan, DrwGra.Xs - 1.0#, y0, DrwGra.Xs + 1.0#, y0)
+                    g.DrawLine(System.Drawing.Pens.DarkCyan, DrwGra.Xs - 1.0!, y0, DrwGra.Xs + 1.0!, y0)
                     g.DrawLine(System.Drawing.Pens.DarkCyan, DrwGra.Xs, y2, DrwGra.Xs, y3)
                 Catch ex As Exception
 

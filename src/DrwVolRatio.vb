@@ -141,7 +141,7 @@ Public Class DrwVolRatio
         KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         '    
         'スクロール・バーの設定
-        HScrollBar1.Maximum = KabDim.Nkab + 9
+        HScrollBar1.Maximum = KabDim.Nkab + 19
         ' Minimum = Ndsp keeps Kst = Ken - Ndsp + 1 at 1 or above while scrolling. At load, this
         ' needs Nkab >= Ndsp.
         HScrollBar1.Minimum = KabDim.Ndsp

@@ -181,4 +181,136 @@ Module Keisan
         CalTurns()
     End Sub
 
+    ''' <summary>
+    ''' The mid-price (highest high + lowest low) / 2 of the N days up to each day, -9999 before day N.
+    ''' </summary>
+    Function MidPrice(ByVal N As Integer) As Single()
+        Dim a(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            a(k) = If(k < N, -9999, (Highest(k, N) + Lowest(k, N)) / 2)
+        Next
+        Return a
+    End Function
+
+    ''' <summary>The highest high of the N days up to day k.</summary>
+    Function Highest(ByVal k As Integer, ByVal N As Integer) As Single
+        Dim h As Single = Hi(k)
+        For m As Integer = k - N + 1 To k - 1
+            If Hi(m) > h Then h = Hi(m)
+        Next
+        Return h
+    End Function
+
+    ''' <summary>The lowest low of the N days up to day k.</summary>
+    Function Lowest(ByVal k As Integer, ByVal N As Integer) As Single
+        Dim l As Single = Lo(k)
+        For m As Integer = k - N + 1 To k - 1
+            If Lo(m) < l Then l = Lo(m)
+        Next
+        Return l
+    End Function
+
+    ''' <summary>
+    ''' The series moved N days later; -9999 where nothing stands N days before.
+    ''' </summary>
+    Function Later(ByVal a() As Single, ByVal N As Integer) As Single()
+        Dim b(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            b(k) = If(k <= N, -9999, a(k - N))
+        Next
+        Return b
+    End Function
+
+    ''' <summary>
+    ''' 一目均衡表: Tnk and Kjn, the mid-prices of Ntnk and Nkjn days; SP1, their mean, and SP2, the
+    ''' mid-price of Nsp2 days, both moved Nkjn days later; TPN, the close Nkjn days later.
+    ''' </summary>
+    Sub CalIchimoku()
+        Tnk = MidPrice(Ntnk)
+        Kjn = MidPrice(Nkjn)
+        Dim cloud(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            cloud(k) = If(Tnk(k) = -9999 Or Kjn(k) = -9999, -9999, (Tnk(k) + Kjn(k)) / 2)
+        Next
+        SP1 = Later(cloud, Nkjn)
+        SP2 = Later(MidPrice(Nsp2), Nkjn)
+        ReDim TPN(Nkab)
+        For k As Integer = 1 To Nkab
+            TPN(k) = If(k + Nkjn > Nkab, -9999, En(k + Nkjn))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' モメンタム: the close less the close Nmom days before.
+    ''' </summary>
+    Sub CalMomentum()
+        ReDim Mom(Nkab)
+        For k As Integer = 1 To Nkab
+            Mom(k) = If(k <= Nmom, -9999, En(k) - En(k - Nmom))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ストキャスティクス: PCK, where the close stands in the range of Npck days (percent); PCD, the
+    ''' sums of its distances from the lows over the sums of the ranges of Npcd days; SD, the
+    ''' Nsd-day mean of PCD. A range of 0 carries the day before on.
+    ''' </summary>
+    Sub CalStochastics()
+        Dim num(Nkab), den(Nkab) As Single
+        ReDim PCK(Nkab), PCD(Nkab), SD(Nkab)
+        For k As Integer = 1 To Nkab
+            PCK(k) = -9999 : PCD(k) = -9999 : SD(k) = -9999
+            If k < Npck Then Continue For
+            Dim ll As Single = Lowest(k, Npck)
+            num(k) = En(k) - ll : den(k) = Highest(k, Npck) - ll
+            PCK(k) = If(den(k) = 0, PCK(k - 1), 100 * num(k) / den(k))
+            If k < Npck + Npcd - 1 Then Continue For
+            Dim sn As Double = 0, sr As Double = 0
+            For m As Integer = k - Npcd + 1 To k
+                sn += num(m) : sr += den(m)
+            Next
+            PCD(k) = If(sr = 0, PCD(k - 1), 100 * sn / sr)
+            If k < Npck + Npcd + Nsd - 2 Then Continue For
+            Dim sum As Double = 0
+            For m As Integer = k - Nsd + 1 To k
+                sum += PCD(m)
+            Next
+            SD(k) = If(PCD(k - Nsd + 1) = -9999, -9999, sum / Nsd)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ボリュームレシオ: VR, 100 * (the volume of the days that closed up + half that of the unchanged)
+    ''' / (that of the days that closed down + half the unchanged) over Nvr days; and RSI.
+    ''' </summary>
+    Sub CalVolRatio()
+        ReDim VR(Nkab)
+        For k As Integer = 1 To Nkab
+            If k <= Nvr Then VR(k) = -9999 : Continue For
+            Dim up As Double = 0, down As Double = 0
+            For m As Integer = k - Nvr + 1 To k
+                If En(m) > En(m - 1) Then up += Dk(m)
+                If En(m) < En(m - 1) Then down += Dk(m)
+                If En(m) = En(m - 1) Then up += Dk(m) / 2 : down += Dk(m) / 2
+            Next
+            VR(k) = If(down = 0, VR(k - 1), 100 * up / down)
+        Next
+        CalRSI()
+    End Sub
+
+    ''' <summary>
+    ''' RSI = 100 * the rises / (the rises + the falls) of the close over Nrsi days, from day Nrsi + 1.
+    ''' </summary>
+    Sub CalRSI()
+        ReDim RSI(Nkab)
+        For k As Integer = 1 To Nkab
+            If k <= Nrsi Then RSI(k) = -9999 : Continue For
+            Dim up As Double = 0, down As Double = 0
+            For m As Integer = k - Nrsi + 1 To k
+                If En(m) > En(m - 1) Then up += En(m) - En(m - 1) Else down += En(m - 1) - En(m)
+            Next
+            RSI(k) = If(up + down = 0, RSI(k - 1), 100 * up / (up + down))
+        Next
+    End Sub
+
 End Module

@@ -36,6 +36,10 @@ Public Class Meigara
             Case 4 : CalMACD() : frm = New DrwMACD
             Case 5 : CalDirMov() : frm = New DrwDirMov
             Case 6 : CalSpwave() : frm = New DrwSpwave
+            Case 7 : CalIchimoku() : frm = New DrwIchimoku
+            Case 8 : CalMomentum() : frm = New DrwMomentum
+            Case 9 : CalStochastics() : frm = New DrwStochastics
+            Case 10 : CalVolRatio() : frm = New DrwVolRatio
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()

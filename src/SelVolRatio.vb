@@ -1,0 +1,17 @@
+Public Class SelVolRatio
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A box that is not a positive number leaves nothing to draw: beep and stay open.
+        If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
+        Nvr = Val(TextBox1.Text)
+        Nrsi = Val(TextBox2.Text)
+        Nsel = 10
+        Tit0 = "ボリュームレシオ"
+        Tit1 = "（ＶＲ" & Nvr & "日，ＲＳＩ" & Nrsi & "日）"
+        TIT = Tit0 & Tit1
+        Dim frm As New Meigara
+        frm.Show()
+        Me.Close()
+    End Sub
+
+End Class
