@@ -315,8 +315,8 @@ Public Class DrwParabo
             If Sec(Xw) = 1 Then
                 Yw = Sar(Xw)
                 WldScr()
-                ' A SAR above the day's high gives a sell arrow, otherwise a buy arrow.
-                If Sar(Xw) > Hi(Xw) Then
+                ' A SAR at or above the day's high gives a sell arrow, otherwise a buy arrow.
+                If Sar(Xw) >= Hi(Xw) Then
                     AroUri(Xs, Ys)
                 Else
                     AroKai(Xs, Ys)

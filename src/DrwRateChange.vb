@@ -310,7 +310,7 @@ Public Class DrwRateChange
             Else
                 g.DrawLine(myWht, Xs, Ys, t0, t1)
             End If
-            Call FxdPnt(Yw, s, Int(Wfxp))
+            Call FxdPnt(Yw, s, Int(Zfxp))
             ss = Microsoft.VisualBasic.Left(s, 1)
             If ss = "-" Then
                 n = 8

@@ -295,13 +295,13 @@ Module Keisan
             Next
             VR(k) = If(down = 0, VR(k - 1), 100 * up / down)
         Next
-        CalRSI()
+        CalRelStrInd()
     End Sub
 
     ''' <summary>
-    ''' RSI = 100 * the rises / (the rises + the falls) of the close over Nrsi days, from day Nrsi + 1.
+    ''' ＲＳＩ: 100 * the rises / (the rises + the falls) of the close over Nrsi days, from day Nrsi + 1.
     ''' </summary>
-    Sub CalRSI()
+    Sub CalRelStrInd()
         ReDim RSI(Nkab)
         For k As Integer = 1 To Nkab
             If k <= Nrsi Then RSI(k) = -9999 : Continue For
@@ -310,6 +310,87 @@ Module Keisan
                 If En(m) > En(m - 1) Then up += En(m) - En(m - 1) Else down += En(m - 1) - En(m)
             Next
             RSI(k) = If(up + down = 0, RSI(k - 1), 100 * up / (up + down))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ＯＢＶ: from 0 on day 1, each day's volume added on a day that closes up, taken off on a day
+    ''' that closes down.
+    ''' </summary>
+    Sub CalOnBalVol()
+        ReDim OBV(Nkab)
+        For k As Integer = 2 To Nkab
+            OBV(k) = OBV(k - 1) + Math.Sign(En(k) - En(k - 1)) * Dk(k)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' パラボリック: Wilder's stop and reverse from day 2, the trend of day 2 set by its close; the
+    ''' acceleration starts at Af0, grows by Af0 with each new extreme up to Afmx. Sec is 1 on a day
+    ''' the trend flips, whose Sar is already the new trend's: the extreme of the old trend.
+    ''' </summary>
+    Sub CalParabo()
+        ReDim Sar(Nkab), Sec(Nkab)
+        Sar(1) = -9999
+        Dim up As Boolean = En(2) >= En(1)
+        Dim ep As Single = If(up, Math.Max(Hi(1), Hi(2)), Math.Min(Lo(1), Lo(2)))
+        Dim af As Single = Af0
+        Sar(2) = If(up, Lo(1), Hi(1))
+        For k As Integer = 3 To Nkab
+            Dim sr As Single = Sar(k - 1) + af * (ep - Sar(k - 1))
+            If up Then
+                sr = Math.Min(sr, Math.Min(Lo(k - 1), Lo(k - 2)))
+                If Lo(k) < sr Then
+                    up = False : sr = Math.Max(ep, Hi(k)) : ep = Lo(k) : af = Af0 : Sec(k) = 1
+                ElseIf Hi(k) > ep Then
+                    ep = Hi(k) : af = Math.Min(af + Af0, Afmx)
+                End If
+            Else
+                sr = Math.Max(sr, Math.Max(Hi(k - 1), Hi(k - 2)))
+                If Hi(k) > sr Then
+                    up = True : sr = Math.Min(ep, Lo(k)) : ep = Hi(k) : af = Af0 : Sec(k) = 1
+                ElseIf Lo(k) < ep Then
+                    ep = Lo(k) : af = Math.Min(af + Af0, Afmx)
+                End If
+            End If
+            Sar(k) = sr
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' ％Ｒオシレーター: -100 * (highest high - close) / (highest high - lowest low) over Npcr days.
+    ''' </summary>
+    Sub CalPcROscil()
+        ReDim Pcr(Nkab)
+        For k As Integer = 1 To Nkab
+            If k < Npcr Then Pcr(k) = -9999 : Continue For
+            Dim hh As Single = Highest(k, Npcr), ll As Single = Lowest(k, Npcr)
+            Pcr(k) = If(hh = ll, Pcr(k - 1), -100 * (hh - En(k)) / (hh - ll))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' サイコロジカルライン: the percent of the last Npsy days that closed above the day before.
+    ''' </summary>
+    Sub CalPsycol()
+        ReDim Psy(Nkab)
+        For k As Integer = 1 To Nkab
+            If k <= Npsy Then Psy(k) = -9999 : Continue For
+            Dim ups As Integer = 0
+            For m As Integer = k - Npsy + 1 To k
+                If En(m) > En(m - 1) Then ups += 1
+            Next
+            Psy(k) = 100 * ups / Npsy
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' 変化率: the percent change of the close from Nroc days before.
+    ''' </summary>
+    Sub CalRateChange()
+        ReDim ROC(Nkab)
+        For k As Integer = 1 To Nkab
+            ROC(k) = If(k <= Nroc, -9999, 100 * (En(k) - En(k - Nroc)) / En(k - Nroc))
         Next
     End Sub
 

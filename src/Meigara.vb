@@ -40,6 +40,12 @@ Public Class Meigara
             Case 8 : CalMomentum() : frm = New DrwMomentum
             Case 9 : CalStochastics() : frm = New DrwStochastics
             Case 10 : CalVolRatio() : frm = New DrwVolRatio
+            Case 11 : CalOnBalVol() : frm = New DrwOnBalVol
+            Case 12 : CalParabo() : frm = New DrwParabo
+            Case 13 : CalPcROscil() : frm = New DrwPcROscil
+            Case 14 : CalPsycol() : frm = New DrwPsycol
+            Case 15 : CalRateChange() : frm = New DrwRateChange
+            Case 16 : CalRelStrInd() : frm = New DrwRelStrInd
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()

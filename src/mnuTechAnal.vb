@@ -40,6 +40,30 @@ Public Class mnuTechAnal
         Dim frm As New SelVolRatio : frm.Show()
     End Sub
 
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        Dim frm As New SelOnBalVol : frm.Show()
+    End Sub
+
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        Dim frm As New SelParabo : frm.Show()
+    End Sub
+
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        Dim frm As New SelPcROscil : frm.Show()
+    End Sub
+
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        Dim frm As New SelPsycol : frm.Show()
+    End Sub
+
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
+        Dim frm As New SelRateChange : frm.Show()
+    End Sub
+
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
+        Dim frm As New SelRelStrInd : frm.Show()
+    End Sub
+
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         ' End stops the whole application, as the charts' own end buttons do.
         Beep() : End

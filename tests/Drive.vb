@@ -35,6 +35,37 @@ Public Module Drive
         Return Enumerable.Range(1, n).Select(Function(d) start + rate * d).ToArray()
     End Function
 
+    ''' <summary>Closes rising 10 yen a day from 1010, each day's high 5 above and low 5 below.</summary>
+    Public Sub WriteSteadyRise()
+        Dim closes = Line(160, 1000, 10)
+        WriteStock(closes, closes.Select(Function(c) c + 5).ToArray(), closes.Select(Function(c) c - 5).ToArray())
+    End Sub
+
+    ''' <summary>
+    ''' Days that alternate from day 2: up 20 yen on 3000 shares, down 10 yen on 1000 shares. The
+    ''' last day closes unchanged when flatEnd is set.
+    ''' </summary>
+    Public Sub WriteAlternatingDays(Optional ByVal flatEnd As Boolean = False)
+        Dim closes(159) As Single, volumes(159) As Double
+        closes(0) = 1000 : volumes(0) = 1000
+        For k = 1 To 159
+            closes(k) = closes(k - 1) + If(k Mod 2 = 1, 20, -10)
+            volumes(k) = If(k Mod 2 = 1, 3000, 1000)
+        Next
+        If flatEnd Then closes(159) = closes(158)
+        WriteStock(closes, volumes:=volumes)
+    End Sub
+
+    ''' <summary>
+    ''' Closes up 10 yen a day to 1400 on day 40, down to 1000 on day 80, up again after it, and
+    ''' unchanged from day flatFrom on; each day's high 5 above the close and low 5 below.
+    ''' </summary>
+    Public Sub WriteZigzag(Optional ByVal flatFrom As Integer = 999)
+        Dim closes = Enumerable.Range(1, 160).Select(Function(d) CSng(If(d <= 40, 1000 + 10 * d,
+            If(d <= 80, 1800 - 10 * d, 200 + 10 * Math.Min(d, flatFrom))))).ToArray()
+        WriteStock(closes, closes.Select(Function(c) c + 5).ToArray(), closes.Select(Function(c) c - 5).ToArray())
+    End Sub
+
     ''' <summary>
     ''' Shows the dialog, fills its boxes in order, clicks 指定ＯＫ and then Meigara's 指定ＯＫ;
     ''' returns the chart that opened.

@@ -7,12 +7,6 @@ Public Class OscillatorTests
         CloseAll()
     End Sub
 
-    ''' <summary>Closes rising 10 yen a day from 1010, each day's high 5 above and low 5 below.</summary>
-    Private Shared Sub WriteSteadyRise()
-        Dim closes = Line(160, 1000, 10)
-        WriteStock(closes, closes.Select(Function(c) c + 5).ToArray(), closes.Select(Function(c) c - 5).ToArray())
-    End Sub
-
     <Fact>
     Public Sub IchimokuOfASteadyRise()
         ' Over N days the mid-price lies 5 * (N - 1) below the close.
@@ -73,14 +67,7 @@ Public Class OscillatorTests
 
     <Fact>
     Public Sub VolRatioOfAlternatingDays()
-        ' Days alternate: up 20 yen on 3000 shares, down 10 yen on 1000 shares.
-        Dim closes(159) As Single, volumes(159) As Double
-        closes(0) = 1000 : volumes(0) = 1000
-        For k = 1 To 159
-            closes(k) = closes(k - 1) + If(k Mod 2 = 1, 20, -10)
-            volumes(k) = If(k Mod 2 = 1, 3000, 1000)
-        Next
-        WriteStock(closes, volumes:=volumes)
+        WriteAlternatingDays()
         Dim chart = OpenChart(New SelVolRatio, "24", "14")
 
         Assert.IsType(Of DrwVolRatio)(chart)
