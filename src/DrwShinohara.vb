@@ -145,8 +145,8 @@ Public Class DrwShinohara
         KabDim.Ken = KabDim.Nkab
         KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         ' Minimum Ndsp keeps Kst = Value - 149 at 1 or above. User scrolling reaches at most
-        ' Maximum - LargeChange + 1, that is Nkab - 10.
-        HScrollBar1.Maximum = KabDim.Nkab + 9
+        ' Maximum - LargeChange + 1, that is Nkab.
+        HScrollBar1.Maximum = KabDim.Nkab + 19
         HScrollBar1.Minimum = KabDim.Ndsp
         HScrollBar1.LargeChange = 20
         HScrollBar1.SmallChange = 2

@@ -394,4 +394,98 @@ Module Keisan
         Next
     End Sub
 
+    ''' <summary>
+    ''' 100 * Spearman's rank correlation of the day number and the close over the N days up to each
+    ''' day; tied closes share their mean rank. A window of equal closes carries the day before on.
+    ''' </summary>
+    Function RankCorrelation(ByVal N As Integer) As Single()
+        Dim c(Nkab) As Single
+        Dim ranks(N - 1) As Double
+        For k As Integer = 1 To Nkab
+            If k < N Then c(k) = -9999 : Continue For
+            For a As Integer = 0 To N - 1
+                Dim below As Integer = 0, same As Integer = 0
+                For b As Integer = 0 To N - 1
+                    If En(k - N + 1 + b) < En(k - N + 1 + a) Then below += 1
+                    If En(k - N + 1 + b) = En(k - N + 1 + a) Then same += 1
+                Next
+                ranks(a) = below + (same + 1) / 2
+            Next
+            ' The day ranks are 1 to N; both rank lists have the mean (N + 1) / 2.
+            Dim mean As Double = (N + 1) / 2, sxy As Double = 0, syy As Double = 0
+            For a As Integer = 0 To N - 1
+                sxy += (a + 1 - mean) * (ranks(a) - mean)
+                syy += (ranks(a) - mean) ^ 2
+            Next
+            Dim sxx As Double = N * (N * N - 1) / 12
+            c(k) = If(syy = 0, c(k - 1), 100 * sxy / Math.Sqrt(sxx * syy))
+        Next
+        Return c
+    End Function
+
+    ''' <summary>
+    ''' 順位相関指数: Cr0 and Cor, the rank correlations of Ncr0 and Ncor days.
+    ''' </summary>
+    Sub CalRnkCorInd()
+        Cr0 = RankCorrelation(Ncr0)
+        Cor = RankCorrelation(Ncor)
+    End Sub
+
+    ''' <summary>
+    ''' 100 * the sum of up over the sum of down for the Nshi days up to each day, from day first on;
+    ''' a sum of down of 0 carries the day before on.
+    ''' </summary>
+    Function Ratio(ByVal up() As Double, ByVal down() As Double, ByVal first As Integer) As Single()
+        Dim r(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            If k < first Then r(k) = -9999 : Continue For
+            Dim su As Double = 0, sd As Double = 0
+            For m As Integer = k - Nshi + 1 To k
+                su += up(m) : sd += down(m)
+            Next
+            r(k) = If(sd = 0, r(k - 1), 100 * su / sd)
+        Next
+        Return r
+    End Function
+
+    ''' <summary>
+    ''' The N-day mean of a series that ended lag days before each day; -9999 until it has N values.
+    ''' </summary>
+    Function LaggedMean(ByVal a() As Single, ByVal N As Integer, ByVal lag As Integer) As Single()
+        Dim b(Nkab) As Single
+        For k As Integer = 1 To Nkab
+            Dim last As Integer = k - lag
+            If last - N + 1 < 1 OrElse a(last - N + 1) = -9999 Then b(k) = -9999 : Continue For
+            Dim sum As Double = 0
+            For m As Integer = last - N + 1 To last
+                sum += a(m)
+            Next
+            b(k) = sum / N
+        Next
+        Return b
+    End Function
+
+    ''' <summary>
+    ''' 篠原レシオ over Nshi days: AR of the highs and lows against the open, BR against the close
+    ''' before, CR against the mid-price before; Fuk1, Fuk2, Shu1 and Shu2, the means of CR over 10,
+    ''' 20, 40 and 62 days that ended 5, 9, 17 and 25 days before.
+    ''' </summary>
+    Sub CalShinohara()
+        Dim au(Nkab), ad(Nkab), bu(Nkab), bd(Nkab), cu(Nkab), cd(Nkab) As Double
+        For k As Integer = 1 To Nkab
+            au(k) = Hi(k) - St(k) : ad(k) = St(k) - Lo(k)
+            If k = 1 Then Continue For
+            bu(k) = Math.Max(0, Hi(k) - En(k - 1)) : bd(k) = Math.Max(0, En(k - 1) - Lo(k))
+            Dim mid As Double = (Hi(k - 1) + Lo(k - 1)) / 2
+            cu(k) = Math.Max(0, Hi(k) - mid) : cd(k) = Math.Max(0, mid - Lo(k))
+        Next
+        AR = Ratio(au, ad, Nshi)
+        BR = Ratio(bu, bd, Nshi + 1)
+        CR = Ratio(cu, cd, Nshi + 1)
+        Fuk1 = LaggedMean(CR, 10, 5)
+        Fuk2 = LaggedMean(CR, 20, 9)
+        Shu1 = LaggedMean(CR, 40, 17)
+        Shu2 = LaggedMean(CR, 62, 25)
+    End Sub
+
 End Module

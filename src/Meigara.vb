@@ -46,6 +46,8 @@ Public Class Meigara
             Case 14 : CalPsycol() : frm = New DrwPsycol
             Case 15 : CalRateChange() : frm = New DrwRateChange
             Case 16 : CalRelStrInd() : frm = New DrwRelStrInd
+            Case 17 : CalRnkCorInd() : frm = New DrwRnkCorInd
+            Case 18 : CalShinohara() : frm = New DrwShinohara
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()

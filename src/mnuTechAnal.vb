@@ -64,6 +64,14 @@ Public Class mnuTechAnal
         Dim frm As New SelRelStrInd : frm.Show()
     End Sub
 
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
+        Dim frm As New SelRnkCorInd : frm.Show()
+    End Sub
+
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
+        Dim frm As New SelShinohara : frm.Show()
+    End Sub
+
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         ' End stops the whole application, as the charts' own end buttons do.
         Beep() : End

@@ -1,0 +1,16 @@
+Public Class SelShinohara
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' A box that is not a positive number leaves nothing to draw: beep and stay open.
+        If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
+        Nshi = Val(TextBox1.Text)
+        Nsel = 18
+        Tit0 = "篠原レシオ"
+        Tit1 = "（" & Nshi & "日）"
+        TIT = Tit0 & Tit1
+        Dim frm As New Meigara
+        frm.Show()
+        Me.Close()
+    End Sub
+
+End Class
