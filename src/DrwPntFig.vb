@@ -454,10 +454,10 @@ Public Class DrwPntFig
         If n > 0 And Rst <= n And n <= Ren Then
             i = jnd(n)
             j = Dno(n)
-            ' dt holds dates as YYMMDD with a two-digit year: years below 10 map to 2000s, others
-            ' to 1900s. For example, 50315 gives 2005/03/15 and 980102 gives 1998/01/02.
+            ' dt holds dates as YYMMDD with a two-digit year of 2000 or later. For example, 50315
+            ' gives 2005/03/15 and 240102 gives 2024/01/02.
             t0 = (dt(Dno(n))) \ 10000 ' t0 = 年
-            If t0 < 10 Then
+            If t0 < 100 Then
                 ss = FNNUM(2000 + t0)
             Else
                 ss = FNNUM(1900 + t0)
@@ -698,13 +698,13 @@ Public Class DrwPntFig
                     i = 1
                     Do While jnd(Tno(m0) + i) = 1
                         ii = Upp(m0) - i * Haba
-                        If ii < Low(m0 - 4) And ii < Low(m0) Then
+                        If ii < Low(m0 - 4) And ii < Low(m0 - 2) Then
                             ind = 1 : Exit Do
                         End If
                         i = i + 1
                     Loop
                     If ind = 1 Then
-                        dy0 = ii
+                        dy0 = ii + Haba
                         jj = Low(m0) : Call MrkUri()
                     End If
                 End If

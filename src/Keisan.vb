@@ -488,4 +488,55 @@ Module Keisan
         Shu2 = LaggedMean(CR, 62, 25)
     End Sub
 
+    ''' <summary>
+    ''' ポイント＆フィギュア from the closes, on boxes of Haba: columns of X (rising, jnd 0) and O
+    ''' (falling, jnd 1) between the box edges Low and Upp. A column grows while the close fills a
+    ''' new box its way and turns when the close fills Nten boxes the other way, the new column
+    ''' starting one box from the old one's end. The first column starts from the box of day 1 once
+    ''' a close fills a box beyond it. Tno is the number of a column's first mark, Dno the day it
+    ''' began; jnd is the direction of each mark, 2 after the last. Also sets the first window.
+    ''' </summary>
+    Sub CalPntFig()
+        Dim size As Integer = Nkab + 100
+        Dim first As Integer, m As Integer = 0
+        ReDim Upp(size), Low(size), Tno(size), Dno(size)
+        For k As Integer = 2 To Nkab
+            Dim top As Single = Haba * Int(En(k) / Haba)
+            Dim bottom As Single = -Haba * Int(-En(k) / Haba)
+            If m = 0 Then
+                Dim floor As Single = Haba * Int(En(1) / Haba), ceiling As Single = -Haba * Int(-En(1) / Haba)
+                If top >= floor + Haba Then m = 1 : first = 0 : Low(1) = floor : Upp(1) = top : Dno(1) = k
+                If bottom <= ceiling - Haba Then m = 1 : first = 1 : Upp(1) = ceiling : Low(1) = bottom : Dno(1) = k
+            ElseIf (first + m - 1) Mod 2 = 0 Then
+                If top > Upp(m) Then
+                    Upp(m) = top
+                ElseIf bottom <= Upp(m) - (Nten + 1) * Haba Then
+                    m += 1 : Upp(m) = Upp(m - 1) - Haba : Low(m) = bottom : Dno(m) = k
+                End If
+            Else
+                If bottom < Low(m) Then
+                    Low(m) = bottom
+                ElseIf top >= Low(m) + (Nten + 1) * Haba Then
+                    m += 1 : Low(m) = Low(m - 1) + Haba : Upp(m) = top : Dno(m) = k
+                End If
+            End If
+        Next
+        Ngyo = m
+        Nmrk = 0
+        Dim marks As New List(Of Integer)
+        For c As Integer = 1 To Ngyo
+            Tno(c) = Nmrk + 1
+            Nmrk += CInt((Upp(c) - Low(c)) / Haba)
+            marks.AddRange(Enumerable.Repeat((first + c - 1) Mod 2, Nmrk - Tno(c) + 1))
+        Next
+        ReDim jnd(Math.Max(size, Nmrk + 1))
+        marks.CopyTo(jnd, 1)
+        jnd(Nmrk + 1) = 2
+        Ren = 10 * ((Ngyo - 1) \ 10 + 1)
+        Rst = Ren - Ndsp + 1
+        If Rst < 1 Then Rst = 1 : Ren = Ndsp
+        Kst = Rst
+        Ken = Math.Min(Ren, Ngyo)
+    End Sub
+
 End Module

@@ -48,6 +48,7 @@ Public Class Meigara
             Case 16 : CalRelStrInd() : frm = New DrwRelStrInd
             Case 17 : CalRnkCorInd() : frm = New DrwRnkCorInd
             Case 18 : CalShinohara() : frm = New DrwShinohara
+            Case 19 : CalPntFig() : frm = New DrwPntFig
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()

@@ -72,6 +72,10 @@ Public Class mnuTechAnal
         Dim frm As New SelShinohara : frm.Show()
     End Sub
 
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
+        Dim frm As New SelPntFig : frm.Show()
+    End Sub
+
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         ' End stops the whole application, as the charts' own end buttons do.
         Beep() : End
