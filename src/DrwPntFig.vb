@@ -658,7 +658,7 @@ Public Class DrwPntFig
                     If Upp(m0 - 4) - Upp(m0 - 3) = Haba And _
                        Upp(m0 - 2) - Upp(m0 - 1) = Haba Then
                         i = 1
-                        Do While jnd(Tno(m0) + i) = 0
+                        Do While jnd(Tno(m0) + i) = 1
                             ii = Upp(m0) - i * Haba
                             If ii < Low(m0 - 2) Then
                                 ind = 1 : Exit Do
@@ -666,7 +666,7 @@ Public Class DrwPntFig
                             i = i + 1
                         Loop
                         If ind = 1 Then
-                            dy0 = ii : jj = Upp(m0 - 2) : Call MrkUri()
+                            dy0 = ii + Haba : jj = Upp(m0 - 2) : Call MrkUri()
                         End If
                     End If
                 End If
@@ -781,14 +781,14 @@ Public Class DrwPntFig
                        Low(m0 - 2) = Low(m0 - 4) And Low(m0 - 4) = Low(m0 - 6) Then
                         i = 1
                         Do While jnd(Tno(m0) + i) = 1
-                            ii = Low(m0) - i * Haba
-                            If ii > Low(m0 - 2) Then
+                            ii = Upp(m0) - i * Haba
+                            If ii < Low(m0 - 2) Then
                                 ind = 1 : Exit Do
                             End If
                             i = i + 1
                         Loop
                         If ind = 1 Then
-                            dy0 = ii : Call MrkUri()
+                            dy0 = ii + Haba : Call MrkUri()
                         End If
                     End If
                 End If
@@ -830,7 +830,7 @@ Public Class DrwPntFig
                             i = i + 1
                         Loop
                         If ind = 1 Then
-                            dy0 = ii : Call MrkUri()
+                            dy0 = ii + Haba : Call MrkUri()
                         End If
                     End If
                 End If
@@ -904,10 +904,10 @@ Public Class DrwPntFig
                 Else
                     ind = 0
                     If Low(m0 - 6) = Low(m0 - 4) And Upp(m0 - 5) = Upp(m0 - 3) And _
-                       (Low(m0 - 4) >= Low(m0 - 2) - 2 * Haba And Low(m0 - 2) >= Upp(m0 - 4) - 7 * Haba) Then
+                       (Low(m0 - 4) >= Low(m0 - 2) - 2 * Haba And Low(m0 - 2) >= Low(m0 - 4) - 7 * Haba) Then
                         i = 1
                         Do While jnd(Tno(m0) + i) = 1
-                            ii = Low(m0) - i * Haba
+                            ii = Upp(m0) - i * Haba
                             If ii < Low(m0 - 2) Then
                                 ind = 1 : Exit Do
                             End If
@@ -949,7 +949,7 @@ Public Class DrwPntFig
                        Upp(m0 - 5) = Upp(m0 - 3) - 2 * Haba And Upp(m0 - 3) = Upp(m0 - 1) - 2 * Haba Then
                         i = 1
                         Do While jnd(Tno(m0) + i) = 1
-                            ii = Low(m0) - i * Haba
+                            ii = Upp(m0) - i * Haba
                             If ii < Low(m0 - 2) Then
                                 ind = 1 : Exit Do
                             End If

@@ -103,4 +103,20 @@ Public Class PntFigTests
         Assert.True(Marked(chart, 6, 1040, False))
     End Sub
 
+    <Theory>
+    <InlineData(3, 6, 1120, "1000 1200 1100 1180 1120 1160 1100")>
+    <InlineData(6, 8, 1100, "1000 1200 1100 1150 1100 1150 1100 1150 1080")>
+    <InlineData(7, 9, 1100, "1200 1100 1150 1110 1160 1100 1150 1110 1160 1080")>
+    <InlineData(9, 7, 1080, "1200 1100 1170 1100 1170 1080 1130 1060")>
+    <InlineData(10, 7, 1140, "1200 1100 1160 1120 1180 1140 1200 1120")>
+    Public Sub SellSignalsMarkTheFirstBoxPastTheBottom(ByVal type As Integer, ByVal m As Integer, ByVal top As Single, ByVal turns As String)
+        ' Each series builds the type's columns, its last O column breaking the bottom it watches
+        ' by two boxes; the mark stands on the first box past that bottom, whose top is given.
+        WriteTurns(turns.Split(" "c).Select(Function(t) CSng(t)).ToArray())
+        Dim chart = OpenPntFig(type)
+
+        Assert.True(Marked(chart, m, top, False))
+        Assert.False(Marked(chart, m, top - 10, False))
+    End Sub
+
 End Class
