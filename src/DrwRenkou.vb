@@ -333,7 +333,7 @@ Public Class DrwRenkou
         Xw0 = Alft
         Xw1 = Alft + Awid
         Ys0 = CSng(Ay0 + Ay1)
-        Ys1 = Ay1 + 20
+        Ys1 = Ay1
         Yw0 = Ymin
         Yw1 = Ymax
 

@@ -539,4 +539,95 @@ Module Keisan
         Ken = Math.Min(Ren, Ngyo)
     End Sub
 
+    ''' <summary>
+    ''' Stores lines or bricks, each (low, top, direction, day), in Low, Upp, jnd and Tno from 1 on,
+    ''' sized to at least Nkab + 100 with the entries past the last at 0; returns their count.
+    ''' </summary>
+    Function StoreLines(ByVal lines As List(Of Single())) As Integer
+        Dim size As Integer = Math.Max(Nkab + 100, lines.Count + 1)
+        ReDim Upp(size), Low(size), Tno(size), Dno(size), jnd(size)
+        For k As Integer = 1 To lines.Count
+            Low(k) = lines(k - 1)(0) : Upp(k) = lines(k - 1)(1)
+            jnd(k) = lines(k - 1)(2) : Tno(k) = lines(k - 1)(3)
+        Next
+        Return lines.Count
+    End Function
+
+    ''' <summary>
+    ''' 練行足: bricks of Haba from the close of day 1. A new brick stands above the last one when
+    ''' the close reaches its top + Haba (rising, jnd 0), below it when the close falls to its
+    ''' bottom - Haba (falling, jnd 1); Tno is the day whose close completed the brick.
+    ''' </summary>
+    Sub CalRenkou()
+        Dim bricks As New List(Of Single())
+        For k As Integer = 2 To Nkab
+            Do
+                Dim last() As Single = If(bricks.Count = 0, New Single() {En(1), En(1)}, bricks.Last())
+                If En(k) >= last(1) + Haba Then
+                    bricks.Add({last(1), last(1) + Haba, 0, k})
+                ElseIf En(k) <= last(0) - Haba Then
+                    bricks.Add({last(0) - Haba, last(0), 1, k})
+                Else
+                    Exit Do
+                End If
+            Loop
+        Next
+        Nren = StoreLines(bricks)
+    End Sub
+
+    ''' <summary>
+    ''' 新値足: lines from the first close that differs from day 1's. A rising line (jnd 0) follows
+    ''' on a new high close, a falling one (jnd 1) on a new low; the direction turns when the close
+    ''' breaks the lowest low (highest top) of the last Nuki lines. Tno is the day. Also sets the
+    ''' first window of 100 lines.
+    ''' </summary>
+    Sub CalShinne()
+        Dim lines As New List(Of Single())
+        For k As Integer = 2 To Nkab
+            If lines.Count = 0 Then
+                If En(k) <> En(1) Then lines.Add({Math.Min(En(1), En(k)), Math.Max(En(1), En(k)), If(En(k) > En(1), 0, 1), k})
+                Continue For
+            End If
+            Dim last() As Single = lines.Last()
+            Dim recent = lines.Skip(Math.Max(0, lines.Count - Nuki))
+            If En(k) > last(1) And (last(2) = 0 Or En(k) > recent.Max(Function(l) l(1))) Then
+                lines.Add({last(1), En(k), 0, k})
+            ElseIf En(k) < last(0) And (last(2) = 1 Or En(k) < recent.Min(Function(l) l(0))) Then
+                lines.Add({En(k), last(0), 1, k})
+            End If
+        Next
+        Nsin = StoreLines(lines)
+        Ren = Math.Max(10 * ((Nsin - 1) \ 10 + 1), 100)
+        Rst = Ren - 99
+        Kst = Rst
+        Ken = Math.Min(Ren, Nsin)
+    End Sub
+
+    ''' <summary>
+    ''' カギ足: lines from the first close Hab1 away from day 1's. A rising line (jnd 0) extends on a
+    ''' higher close and turns when the close falls Hab1 below its top, the falling line running
+    ''' from that top to the close; the mirror for a falling line (jnd 1). Tno is the day whose
+    ''' close last set the line's end.
+    ''' </summary>
+    Sub CalKagiasi()
+        Dim lines As New List(Of Single())
+        For k As Integer = 2 To Nkab
+            If lines.Count = 0 Then
+                If Math.Abs(En(k) - En(1)) >= Hab1 Then lines.Add({Math.Min(En(1), En(k)), Math.Max(En(1), En(k)), If(En(k) > En(1), 0, 1), k})
+                Continue For
+            End If
+            Dim last() As Single = lines.Last()
+            If last(2) = 0 And En(k) > last(1) Then
+                last(1) = En(k) : last(3) = k
+            ElseIf last(2) = 0 And En(k) <= last(1) - Hab1 Then
+                lines.Add({En(k), last(1), 1, k})
+            ElseIf last(2) = 1 And En(k) < last(0) Then
+                last(0) = En(k) : last(3) = k
+            ElseIf last(2) = 1 And En(k) >= last(0) + Hab1 Then
+                lines.Add({last(0), En(k), 0, k})
+            End If
+        Next
+        Nkgi = StoreLines(lines)
+    End Sub
+
 End Module

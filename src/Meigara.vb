@@ -49,6 +49,9 @@ Public Class Meigara
             Case 17 : CalRnkCorInd() : frm = New DrwRnkCorInd
             Case 18 : CalShinohara() : frm = New DrwShinohara
             Case 19 : CalPntFig() : frm = New DrwPntFig
+            Case 20 : CalRenkou() : frm = New DrwRenkou
+            Case 21 : CalShinne() : frm = New DrwShinne
+            Case 22 : CalKagiasi() : frm = New drwKagiasi
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
         frm.Show()
@@ -60,7 +63,7 @@ Public Class Meigara
     ''' <summary>
     ''' Reads a price file, one day a line "YYMMDD,open,high,low,close,volume" oldest first, into
     ''' KabDim days 1 to Nkab, day 0 repeating day 1. A file that cannot be read or holds fewer
-    ''' days than a chart shows is refused with a message, and KabDim is left as it was.
+    ''' than the 150 days a chart shows is refused with a message, and KabDim is left as it was.
     ''' </summary>
     Private Function LoadKab(ByVal path As String) As Boolean
         Dim days As New List(Of String())
@@ -75,8 +78,9 @@ Public Class Meigara
             MsgBox("株価ファイルを読めません：" & path, MsgBoxStyle.Exclamation)
             Return False
         End Try
-        If days.Count < Ndsp Then
-            MsgBox("株価データが" & days.Count & "日分しかありません（" & Ndsp & "日以上必要です）：" & path, MsgBoxStyle.Exclamation)
+        ' Every chart shows 150 days (the non-time charts set Ndsp to 100 for their lines).
+        If days.Count < 150 Then
+            MsgBox("株価データが" & days.Count & "日分しかありません（150日以上必要です）：" & path, MsgBoxStyle.Exclamation)
             Return False
         End If
 

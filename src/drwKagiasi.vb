@@ -137,7 +137,7 @@ Public Class DrwKagiasi
         HScrollBar1.Minimum = Ndsp
         HScrollBar1.LargeChange = 50
         HScrollBar1.SmallChange = 10
-        HScrollBar1.Value = Ren
+        HScrollBar1.Value = Ren + 31
         MyGraph()
     End Sub
 
@@ -259,7 +259,7 @@ Public Class DrwKagiasi
         Xw0 = Alft
         Xw1 = Alft + Awid
         Ys0 = Ay0 + Ay1
-        Ys1 = Ay1 + 20
+        Ys1 = Ay1
         Yw0 = Ymin
         Yw1 = Ymax
         WSCOEF()

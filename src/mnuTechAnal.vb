@@ -76,6 +76,18 @@ Public Class mnuTechAnal
         Dim frm As New SelPntFig : frm.Show()
     End Sub
 
+    Private Sub Button20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button20.Click
+        Dim frm As New SelRenkou : frm.Show()
+    End Sub
+
+    Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
+        Dim frm As New SelShinne : frm.Show()
+    End Sub
+
+    Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
+        Dim frm As New SelKagiasi : frm.Show()
+    End Sub
+
     Private Sub Button23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button23.Click
         ' End stops the whole application, as the charts' own end buttons do.
         Beep() : End

@@ -85,6 +85,12 @@ Public Module Drive
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Moves the mouse over a chart to the point x, y of its client area.</summary>
+    Public Sub Hover(ByVal form As Form, ByVal x As Integer, ByVal y As Integer)
+        GetType(Control).GetMethod("OnMouseMove", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(
+            form, {New MouseEventArgs(MouseButtons.None, 0, x, y, 0)})
+    End Sub
+
     ''' <summary>The text of a chart's box.</summary>
     Public Function Box(ByVal form As Form, ByVal k As Integer) As String
         Return form.Controls("TextBox" & k).Text.Trim()

@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
 Imports TechAnal
 
 Public Class PntFigTests
@@ -65,8 +64,7 @@ Public Class PntFigTests
         ' three boxes from 1110 down to 1080.
         WriteTurns(1000, 1100, 1070, 1120, 1080)
         Dim chart = OpenPntFig(1)
-        GetType(Control).GetMethod("OnMouseMove", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(
-            chart, {New MouseEventArgs(MouseButtons.None, 0, 5, 5, 0)})
+        Hover(chart, 5, 5)
 
         Assert.Equal(2, Tempor.Ngyo)
         Assert.Equal({1000.0!, 1120.0!, 1080.0!, 1110.0!}, {Tempor.Low(1), Tempor.Upp(1), Tempor.Low(2), Tempor.Upp(2)})
