@@ -256,27 +256,16 @@ Module Keisan
     ''' Nsd-day mean of PCD. A range of 0 carries the day before on.
     ''' </summary>
     Sub CalStochastics()
-        Dim num(Nkab), den(Nkab) As Single
-        ReDim PCK(Nkab), PCD(Nkab), SD(Nkab)
+        Dim num(Nkab), den(Nkab) As Double
+        ReDim PCK(Nkab)
         For k As Integer = 1 To Nkab
-            PCK(k) = -9999 : PCD(k) = -9999 : SD(k) = -9999
-            If k < Npck Then Continue For
+            If k < Npck Then PCK(k) = -9999 : Continue For
             Dim ll As Single = Lowest(k, Npck)
             num(k) = En(k) - ll : den(k) = Highest(k, Npck) - ll
             PCK(k) = If(den(k) = 0, PCK(k - 1), 100 * num(k) / den(k))
-            If k < Npck + Npcd - 1 Then Continue For
-            Dim sn As Double = 0, sr As Double = 0
-            For m As Integer = k - Npcd + 1 To k
-                sn += num(m) : sr += den(m)
-            Next
-            PCD(k) = If(sr = 0, PCD(k - 1), 100 * sn / sr)
-            If k < Npck + Npcd + Nsd - 2 Then Continue For
-            Dim sum As Double = 0
-            For m As Integer = k - Nsd + 1 To k
-                sum += PCD(m)
-            Next
-            SD(k) = If(PCD(k - Nsd + 1) = -9999, -9999, sum / Nsd)
         Next
+        PCD = Ratio(num, den, Npcd, Npck + Npcd - 1)
+        SD = LaggedMean(PCD, Nsd, 0)
     End Sub
 
     ''' <summary>
@@ -284,17 +273,12 @@ Module Keisan
     ''' / (that of the days that closed down + half the unchanged) over Nvr days; and RSI.
     ''' </summary>
     Sub CalVolRatio()
-        ReDim VR(Nkab)
-        For k As Integer = 1 To Nkab
-            If k <= Nvr Then VR(k) = -9999 : Continue For
-            Dim up As Double = 0, down As Double = 0
-            For m As Integer = k - Nvr + 1 To k
-                If En(m) > En(m - 1) Then up += Dk(m)
-                If En(m) < En(m - 1) Then down += Dk(m)
-                If En(m) = En(m - 1) Then up += Dk(m) / 2 : down += Dk(m) / 2
-            Next
-            VR(k) = If(down = 0, VR(k - 1), 100 * up / down)
+        Dim up(Nkab), down(Nkab) As Double
+        For k As Integer = 2 To Nkab
+            If En(k) >= En(k - 1) Then up(k) = If(En(k) = En(k - 1), Dk(k) / 2, Dk(k))
+            If En(k) <= En(k - 1) Then down(k) = If(En(k) = En(k - 1), Dk(k) / 2, Dk(k))
         Next
+        VR = Ratio(up, down, Nvr, Nvr + 1)
         CalRelStrInd()
     End Sub
 
@@ -302,15 +286,11 @@ Module Keisan
     ''' ＲＳＩ: 100 * the rises / (the rises + the falls) of the close over Nrsi days, from day Nrsi + 1.
     ''' </summary>
     Sub CalRelStrInd()
-        ReDim RSI(Nkab)
-        For k As Integer = 1 To Nkab
-            If k <= Nrsi Then RSI(k) = -9999 : Continue For
-            Dim up As Double = 0, down As Double = 0
-            For m As Integer = k - Nrsi + 1 To k
-                If En(m) > En(m - 1) Then up += En(m) - En(m - 1) Else down += En(m - 1) - En(m)
-            Next
-            RSI(k) = If(up + down = 0, RSI(k - 1), 100 * up / (up + down))
+        Dim rise(Nkab), move(Nkab) As Double
+        For k As Integer = 2 To Nkab
+            rise(k) = Math.Max(0, En(k) - En(k - 1)) : move(k) = Math.Abs(En(k) - En(k - 1))
         Next
+        RSI = Ratio(rise, move, Nrsi, Nrsi + 1)
     End Sub
 
     ''' <summary>
@@ -373,15 +353,11 @@ Module Keisan
     ''' サイコロジカルライン: the percent of the last Npsy days that closed above the day before.
     ''' </summary>
     Sub CalPsycol()
-        ReDim Psy(Nkab)
-        For k As Integer = 1 To Nkab
-            If k <= Npsy Then Psy(k) = -9999 : Continue For
-            Dim ups As Integer = 0
-            For m As Integer = k - Npsy + 1 To k
-                If En(m) > En(m - 1) Then ups += 1
-            Next
-            Psy(k) = 100 * ups / Npsy
+        Dim ups(Nkab), days(Nkab) As Double
+        For k As Integer = 2 To Nkab
+            ups(k) = If(En(k) > En(k - 1), 1, 0) : days(k) = 1
         Next
+        Psy = Ratio(ups, days, Npsy, Npsy + 1)
     End Sub
 
     ''' <summary>
@@ -432,18 +408,18 @@ Module Keisan
     End Sub
 
     ''' <summary>
-    ''' 100 * the sum of up over the sum of down for the Nshi days up to each day, from day first on;
-    ''' a sum of down of 0 carries the day before on.
+    ''' 100 * the sum of part over the sum of whole for the N days up to each day, from day first
+    ''' on; a sum of whole of 0 carries the day before on.
     ''' </summary>
-    Function Ratio(ByVal up() As Double, ByVal down() As Double, ByVal first As Integer) As Single()
+    Function Ratio(ByVal part() As Double, ByVal whole() As Double, ByVal N As Integer, ByVal first As Integer) As Single()
         Dim r(Nkab) As Single
         For k As Integer = 1 To Nkab
             If k < first Then r(k) = -9999 : Continue For
-            Dim su As Double = 0, sd As Double = 0
-            For m As Integer = k - Nshi + 1 To k
-                su += up(m) : sd += down(m)
+            Dim sp As Double = 0, sw As Double = 0
+            For m As Integer = k - N + 1 To k
+                sp += part(m) : sw += whole(m)
             Next
-            r(k) = If(sd = 0, r(k - 1), 100 * su / sd)
+            r(k) = If(sw = 0, r(k - 1), 100 * sp / sw)
         Next
         Return r
     End Function
@@ -479,9 +455,9 @@ Module Keisan
             Dim mid As Double = (Hi(k - 1) + Lo(k - 1)) / 2
             cu(k) = Math.Max(0, Hi(k) - mid) : cd(k) = Math.Max(0, mid - Lo(k))
         Next
-        AR = Ratio(au, ad, Nshi)
-        BR = Ratio(bu, bd, Nshi + 1)
-        CR = Ratio(cu, cd, Nshi + 1)
+        AR = Ratio(au, ad, Nshi, Nshi)
+        BR = Ratio(bu, bd, Nshi, Nshi + 1)
+        CR = Ratio(cu, cd, Nshi, Nshi + 1)
         Fuk1 = LaggedMean(CR, 10, 5)
         Fuk2 = LaggedMean(CR, 20, 9)
         Shu1 = LaggedMean(CR, 40, 17)

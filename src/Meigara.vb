@@ -61,6 +61,20 @@ Public Class Meigara
     End Sub
 
     ''' <summary>
+    ''' What a chart's dialog does on 指定ＯＫ once it has stored the parameters: records the chart
+    ''' chosen (Nsel) and its title, opens the stock chooser and closes the dialog.
+    ''' </summary>
+    Public Shared Sub Choose(ByVal dialog As Form, ByVal sel As Integer, ByVal name As String, ByVal conditions As String)
+        Nsel = sel
+        Tit0 = name
+        Tit1 = conditions
+        TIT = Tit0 & Tit1
+        Dim frm As New Meigara
+        frm.Show()
+        dialog.Close()
+    End Sub
+
+    ''' <summary>
     ''' Reads a price file, one day a line "YYMMDD,open,high,low,close,volume" oldest first, into
     ''' KabDim days 1 to Nkab, day 0 repeating day 1. A file that cannot be read or holds fewer
     ''' than the 150 days a chart shows is refused with a message, and KabDim is left as it was.

@@ -5,13 +5,7 @@ Public Class SelBollin
         If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
         Nmav = Val(TextBox1.Text)
         Haba = Val(TextBox2.Text)
-        Nsel = 1
-        Tit0 = "ボリンジャーバンド"
-        Tit1 = "（" & Nmav & "日，±" & Haba & "σ）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 1, "ボリンジャーバンド", "（" & Nmav & "日，±" & Haba & "σ）")
     End Sub
 
 End Class

@@ -4,13 +4,7 @@ Public Class SelDirMov
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Ndmi = Val(TextBox1.Text)
-        Nsel = 5
-        Tit0 = "方向性指数（ＤＭＩ）"
-        Tit1 = "（" & Ndmi & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 5, "方向性指数（ＤＭＩ）", "（" & Ndmi & "日）")
     End Sub
 
 End Class

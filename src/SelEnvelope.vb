@@ -8,13 +8,7 @@ Public Class SelEnvelope
         Nmav = Val(TextBox1.Text)
         Hab1 = Val(TextBox2.Text)
         Hab2 = Val(TextBox3.Text)
-        Nsel = 2
-        Tit0 = "エンベロープ"
-        Tit1 = "（" & Nmav & "日，±" & Hab1 & "％，±" & Hab2 & "％）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 2, "エンベロープ", "（" & Nmav & "日，±" & Hab1 & "％，±" & Hab2 & "％）")
     End Sub
 
 End Class

@@ -6,13 +6,7 @@ Public Class SelIchimoku
         Ntnk = Val(TextBox1.Text)
         Nkjn = Val(TextBox2.Text)
         Nsp2 = Val(TextBox3.Text)
-        Nsel = 7
-        Tit0 = "一目均衡表"
-        Tit1 = "（" & Ntnk & "日，" & Nkjn & "日，" & Nsp2 & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 7, "一目均衡表", "（" & Ntnk & "日，" & Nkjn & "日，" & Nsp2 & "日）")
     End Sub
 
 End Class

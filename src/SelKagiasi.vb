@@ -4,13 +4,7 @@ Public Class SelKagiasi
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Hab1 = Val(TextBox1.Text)
-        Nsel = 22
-        Tit0 = "カギ足"
-        Tit1 = "（" & Hab1 & "円）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 22, "カギ足", "（" & Hab1 & "円）")
     End Sub
 
 End Class

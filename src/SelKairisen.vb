@@ -5,13 +5,7 @@ Public Class SelKairisen
         If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
         SMOV = Val(TextBox1.Text)
         LMOV = Val(TextBox2.Text)
-        Nsel = 3
-        Tit0 = "移動平均乖離率"
-        Tit1 = "（" & SMOV & "日，" & LMOV & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 3, "移動平均乖離率", "（" & SMOV & "日，" & LMOV & "日）")
     End Sub
 
 End Class

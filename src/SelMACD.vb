@@ -6,13 +6,7 @@ Public Class SelMACD
         Nmv1 = Val(TextBox1.Text)
         Nmv2 = Val(TextBox2.Text)
         Nsig = Val(TextBox3.Text)
-        Nsel = 4
-        Tit0 = "ＭＡＣＤ"
-        Tit1 = "（" & Nmv1 & "日，" & Nmv2 & "日，シグナル" & Nsig & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 4, "ＭＡＣＤ", "（" & Nmv1 & "日，" & Nmv2 & "日，シグナル" & Nsig & "日）")
     End Sub
 
 End Class

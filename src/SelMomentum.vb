@@ -4,13 +4,7 @@ Public Class SelMomentum
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Nmom = Val(TextBox1.Text)
-        Nsel = 8
-        Tit0 = "モメンタム"
-        Tit1 = "（" & Nmom & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 8, "モメンタム", "（" & Nmom & "日）")
     End Sub
 
 End Class

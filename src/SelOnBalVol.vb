@@ -1,13 +1,7 @@
 Public Class SelOnBalVol
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Nsel = 11
-        Tit0 = "ＯＢＶ"
-        Tit1 = ""
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 11, "ＯＢＶ", "")
     End Sub
 
 End Class

@@ -5,13 +5,7 @@ Public Class SelParabo
         If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
         Af0 = Val(TextBox1.Text)
         Afmx = Val(TextBox2.Text)
-        Nsel = 12
-        Tit0 = "パラボリック"
-        Tit1 = "（ＡＦ" & Af0 & "，最大" & Afmx & "）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 12, "パラボリック", "（ＡＦ" & Af0 & "，最大" & Afmx & "）")
     End Sub
 
 End Class

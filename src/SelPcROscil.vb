@@ -4,13 +4,7 @@ Public Class SelPcROscil
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Npcr = Val(TextBox1.Text)
-        Nsel = 13
-        Tit0 = "％Ｒオシレーター"
-        Tit1 = "（" & Npcr & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 13, "％Ｒオシレーター", "（" & Npcr & "日）")
     End Sub
 
 End Class

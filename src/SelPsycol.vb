@@ -4,13 +4,7 @@ Public Class SelPsycol
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Npsy = Val(TextBox1.Text)
-        Nsel = 14
-        Tit0 = "サイコロジカルライン"
-        Tit1 = "（" & Npsy & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 14, "サイコロジカルライン", "（" & Npsy & "日）")
     End Sub
 
 End Class

@@ -4,13 +4,7 @@ Public Class SelRateChange
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Nroc = Val(TextBox1.Text)
-        Nsel = 15
-        Tit0 = "変化率（ＲＯＣ）"
-        Tit1 = "（" & Nroc & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 15, "変化率（ＲＯＣ）", "（" & Nroc & "日）")
     End Sub
 
 End Class

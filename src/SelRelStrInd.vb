@@ -4,13 +4,7 @@ Public Class SelRelStrInd
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Nrsi = Val(TextBox1.Text)
-        Nsel = 16
-        Tit0 = "ＲＳＩ"
-        Tit1 = "（" & Nrsi & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 16, "ＲＳＩ", "（" & Nrsi & "日）")
     End Sub
 
 End Class

@@ -5,13 +5,7 @@ Public Class SelRnkCorInd
         If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
         Ncr0 = Val(TextBox1.Text)
         Ncor = Val(TextBox2.Text)
-        Nsel = 17
-        Tit0 = "順位相関指数（ＲＣＩ）"
-        Tit1 = "（" & Ncr0 & "日，" & Ncor & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 17, "順位相関指数（ＲＣＩ）", "（" & Ncr0 & "日，" & Ncor & "日）")
     End Sub
 
 End Class

@@ -4,13 +4,7 @@ Public Class SelShinne
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Nuki = Val(TextBox1.Text)
-        Nsel = 21
-        Tit0 = "新値足"
-        Tit1 = "（" & Nuki & "本抜き）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 21, "新値足", "（" & Nuki & "本抜き）")
     End Sub
 
 End Class

@@ -4,13 +4,7 @@ Public Class SelShinohara
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Nshi = Val(TextBox1.Text)
-        Nsel = 18
-        Tit0 = "篠原レシオ"
-        Tit1 = "（" & Nshi & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 18, "篠原レシオ", "（" & Nshi & "日）")
     End Sub
 
 End Class

@@ -6,13 +6,7 @@ Public Class SelSpwave
         SMOV = Val(TextBox1.Text)
         LMOV = Val(TextBox2.Text)
         Rtnt = Val(TextBox3.Text)
-        Nsel = 6
-        Tit0 = "ＳＰ波"
-        Tit1 = "（" & SMOV & "日，" & LMOV & "日，転換" & Rtnt & "％）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 6, "ＳＰ波", "（" & SMOV & "日，" & LMOV & "日，転換" & Rtnt & "％）")
     End Sub
 
 End Class

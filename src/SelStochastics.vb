@@ -6,13 +6,7 @@ Public Class SelStochastics
         Npck = Val(TextBox1.Text)
         Npcd = Val(TextBox2.Text)
         Nsd = Val(TextBox3.Text)
-        Nsel = 9
-        Tit0 = "ストキャスティクス"
-        Tit1 = "（％Ｋ" & Npck & "日，％Ｄ" & Npcd & "日，ＳＤ" & Nsd & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 9, "ストキャスティクス", "（％Ｋ" & Npck & "日，％Ｄ" & Npcd & "日，ＳＤ" & Nsd & "日）")
     End Sub
 
 End Class

@@ -5,13 +5,7 @@ Public Class SelVolRatio
         If Val(TextBox1.Text) <= 0 Or Val(TextBox2.Text) <= 0 Then Beep() : Exit Sub
         Nvr = Val(TextBox1.Text)
         Nrsi = Val(TextBox2.Text)
-        Nsel = 10
-        Tit0 = "ボリュームレシオ"
-        Tit1 = "（ＶＲ" & Nvr & "日，ＲＳＩ" & Nrsi & "日）"
-        TIT = Tit0 & Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
+        Meigara.Choose(Me, 10, "ボリュームレシオ", "（ＶＲ" & Nvr & "日，ＲＳＩ" & Nrsi & "日）")
     End Sub
 
 End Class
