@@ -88,7 +88,7 @@ Public Class Meigara
                 If f.Length < 6 Then Throw New InvalidDataException(line)
                 days.Add(f)
             Next
-        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException
+        Catch ex As Exception When TypeOf ex Is IOException Or TypeOf ex Is UnauthorizedAccessException Or TypeOf ex Is InvalidDataException
             MsgBox("株価ファイルを読めません：" & path, MsgBoxStyle.Exclamation)
             Return False
         End Try

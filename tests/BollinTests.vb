@@ -34,11 +34,13 @@ Public Class BollinTests
     End Sub
 
     <Fact>
-    Public Sub MeigaraRefusesAShortPriceFile()
+    Public Sub MeigaraRefusesAShortOrMissingPriceFile()
         WriteStock(Line(149, 1000, 10))
         KabDim.Nkab = 7
         Dim chooser As New Meigara
         chooser.Show()
+        Assert.True(ShowsMessage(Sub() Click(chooser)))
+        IO.File.Delete(IO.Path.Combine(MeiLst.Fdir, "1001.csv"))
         Assert.True(ShowsMessage(Sub() Click(chooser)))
         Assert.True(chooser.Visible)
         Assert.Equal(7, KabDim.Nkab)
