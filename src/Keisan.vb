@@ -5,25 +5,11 @@
 Module Keisan
 
     ''' <summary>
-    ''' The N-day simple mean of the closes, -9999 before day N.
-    ''' </summary>
-    Function MeanClose(ByVal N As Integer) As Single()
-        Dim a(Nkab) As Single
-        Dim sum As Double = 0
-        For k As Integer = 1 To Nkab
-            sum += En(k)
-            If k > N Then sum -= En(k - N)
-            a(k) = If(k < N, -9999, sum / N)
-        Next
-        Return a
-    End Function
-
-    ''' <summary>
     ''' ボリンジャーバンド: MAV, the Nmav-day mean of the closes, and Sig, the population standard
     ''' deviation of the same closes.
     ''' </summary>
     Sub CalBollin()
-        MAV = MeanClose(Nmav)
+        MAV = LaggedMean(En, Nmav, 0)
         ReDim Sig(Nkab)
         For k As Integer = 1 To Nkab
             If k < Nmav Then Sig(k) = -9999 : Continue For
@@ -68,8 +54,8 @@ Module Keisan
     ''' The SMOV- and LMOV-day means SMAV and MAV and the closes' distances from them, SMKR and MKR.
     ''' </summary>
     Sub CalMeans()
-        SMAV = MeanClose(SMOV) : SMKR = Distance(SMAV)
-        MAV = MeanClose(LMOV) : MKR = Distance(MAV)
+        SMAV = LaggedMean(En, SMOV, 0) : SMKR = Distance(SMAV)
+        MAV = LaggedMean(En, LMOV, 0) : MKR = Distance(MAV)
     End Sub
 
     ''' <summary>
@@ -111,7 +97,7 @@ Module Keisan
     ''' エンベロープ: MAV, the Nmav-day mean of the closes; the chart draws the bands from it.
     ''' </summary>
     Sub CalEnvelope()
-        MAV = MeanClose(Nmav)
+        MAV = LaggedMean(En, Nmav, 0)
     End Sub
 
     ''' <summary>
@@ -257,13 +243,11 @@ Module Keisan
     ''' </summary>
     Sub CalStochastics()
         Dim num(Nkab), den(Nkab) As Double
-        ReDim PCK(Nkab)
-        For k As Integer = 1 To Nkab
-            If k < Npck Then PCK(k) = -9999 : Continue For
+        For k As Integer = Npck To Nkab
             Dim ll As Single = Lowest(k, Npck)
             num(k) = En(k) - ll : den(k) = Highest(k, Npck) - ll
-            PCK(k) = If(den(k) = 0, PCK(k - 1), 100 * num(k) / den(k))
         Next
+        PCK = Ratio(num, den, 1, Npck)
         PCD = Ratio(num, den, Npcd, Npck + Npcd - 1)
         SD = LaggedMean(PCD, Nsd, 0)
     End Sub
@@ -338,15 +322,16 @@ Module Keisan
     End Sub
 
     ''' <summary>
-    ''' ％Ｒオシレーター: -100 * (highest high - close) / (highest high - lowest low) over Npcr days.
+    ''' ％Ｒオシレーター: -100 * (highest high - close) / (highest high - lowest low) over Npcr days;
+    ''' a range of 0 carries the day before on.
     ''' </summary>
     Sub CalPcROscil()
-        ReDim Pcr(Nkab)
-        For k As Integer = 1 To Nkab
-            If k < Npcr Then Pcr(k) = -9999 : Continue For
-            Dim hh As Single = Highest(k, Npcr), ll As Single = Lowest(k, Npcr)
-            Pcr(k) = If(hh = ll, Pcr(k - 1), -100 * (hh - En(k)) / (hh - ll))
+        Dim below(Nkab), range(Nkab) As Double
+        For k As Integer = Npcr To Nkab
+            Dim hh As Single = Highest(k, Npcr)
+            below(k) = En(k) - hh : range(k) = hh - Lowest(k, Npcr)
         Next
+        Pcr = Ratio(below, range, 1, Npcr)
     End Sub
 
     ''' <summary>
