@@ -366,11 +366,10 @@ Public Class DrwRateChange
     End Sub
 
     Public Sub SCALE4()
-        ' This aims at about 20 ticks over the range, and the Integer assignment rounds. For Min
-        ' 812 and Max 1340: 528 / 20 gives 26, TIC 10, 26 / 10 rounds to 3, TIC 20, Ntv 100, Fxp
-        ' 0, and the axis runs from 800 to 1400.
-        Dim Ne As Integer = (Max - Min) / 20    'TICの仮定(TIC幅の仮定)
-        ' When Max - Min is 10 or less, Ne rounds to 0 and Log(0) gives no usable tick.
+        ' This aims at about 20 ticks over the range. For Min 812 and Max 1340: 528 / 20 gives
+        ' 26.4, TIC 10, 26.4 / 10 gives 2.64, TIC 20, Ntv 100, Fxp 0, and the axis runs from 800
+        ' to 1400. A range of a few points gets a step below 1, e.g. 0.25 with Fxp 2.
+        Dim Ne As Single = (Max - Min) / 20    'TICの仮定(TIC幅の仮定)
         TIC = 10 ^ Int(Math.Log(Ne) / Math.Log(10)) 'TICの算出(TIC幅の仮定と同じ桁の数値)
         Ne = Ne / TIC
         If Ne >= 5 Then

@@ -74,6 +74,17 @@ Public Class SignalTests
     End Sub
 
     <Fact>
+    Public Sub RateOfChangeChartDrawsAWindowOfFewPoints()
+        ' Closes rising 1 yen a day from 1001: over the newest 150 days the ROC stays near 1 %.
+        WriteStock(Line(160, 1000, 1))
+        Dim chart = OpenChart(New SelRateChange, "12")
+
+        Assert.IsType(Of DrwRateChange)(chart)
+        Assert.Equal(100 * 12 / 1148, Tempor.ROC(160), 3)
+        Assert.Equal("1.0", Box(chart, 8))
+    End Sub
+
+    <Fact>
     Public Sub RsiCarriesThroughAFlatSpell()
         ' Unchanged from day 120 on: from day 134 no close moves in 14 days.
         WriteZigzag(flatFrom:=120)
