@@ -185,7 +185,7 @@ Public Class DrwRenkou
 
         HScrollBar1.LargeChange = 50
         HScrollBar1.SmallChange = 10
-        HScrollBar1.Value = Ren
+        HScrollBar1.Value = Ren + 31
 
         ' ---------------
 

@@ -37,6 +37,24 @@ Public Class LineChartTests
     End Sub
 
     <Fact>
+    Public Sub RenkoScrollArrowsMoveTheWindowTenBricks()
+        ' A brick a day: 159 bricks, shown from 61 to 160; each arrow fires Scroll and EndScroll
+        ' as a click does.
+        WriteStock(Line(160, 1000, 10))
+        Dim chart = OpenChart(New SelRenkou, "10")
+        Dim bar = chart.Controls("HScrollBar1")
+        Dim arrow = Sub(name As String) GetType(ScrollBar).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(bar, Nothing)
+
+        Assert.Equal({61, 160}, {Tempor.Rst, Tempor.Ren})
+        arrow("SmallDecrement")
+        Assert.Equal({51, 150, 51, 150}, {Tempor.Rst, Tempor.Ren, KabDim.Kst, KabDim.Ken})
+        Assert.Equal("150", Box(chart, 8))
+        arrow("SmallIncrement")
+        ' The drawing (Kst to Ken) stops at the last brick.
+        Assert.Equal({61, 160, 61, 159}, {Tempor.Rst, Tempor.Ren, KabDim.Kst, KabDim.Ken})
+    End Sub
+
+    <Fact>
     Public Sub NewPriceLinesTurnOnlyPastTheLastThree()
         ' Day 2 is unchanged; new highs on days 3, 4, 5 and 7; 1015 on day 8 stays above the
         ' lowest low of the last three lines, 1005 on day 9 breaks it; new lows follow (the chart
