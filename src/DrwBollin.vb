@@ -421,10 +421,10 @@ L3:
         Dim g As Graphics
         g = CreateGraphics()
         g.Clear(SystemColors.ActiveBorder)
-        MyGraph()
         ' The new window ends at the scrolled-to day, and Kst is kept Ndsp - 1 days earlier.
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        MyGraph()
         n = Ken
         DISP_KAB()
     End Sub

@@ -817,11 +817,11 @@ Public Class DrwDirMov
 
         ' Erases the whole form surface before redrawing.
         g.Clear(SystemColors.ActiveBorder)
-        Call EachCalculation()
-        Call DrawEachGraph()
-
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+
+        Call EachCalculation()
+        Call DrawEachGraph()
 
         n = Ken
         Call DISP_KAB()

@@ -522,11 +522,10 @@ Public Class DrwEnvelope
         myDC = Me.CreateGraphics
         myDC.Clear(System.Drawing.SystemColors.ActiveBorder)
 
-        MyGraph()
-
         Ken = e.NewValue
         ' This keeps the window at Ndsp days ending at the scroll value.
         Kst = Ken - Ndsp + 1
+        MyGraph()
         n = Ken
         DISP_KAB()
     End Sub

@@ -596,15 +596,15 @@ Public Class DrwIchimoku
         Dim s As Graphics = CreateGraphics()
         s.Clear(System.Drawing.SystemColors.ActiveBorder)
 
+        ' Ken follows the scroll value, and Kst keeps the window at Ndsp days. The value boxes
+        ' then show the last visible day.
+        KabDim.Ken = e.NewValue
+        KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
 
         '*** 描画
         Call EachCalculation()
         Call DrawEachGraph()
 
-        ' Ken follows the scroll value, and Kst keeps the window at Ndsp days. The value boxes
-        ' then show the last visible day.
-        KabDim.Ken = e.NewValue
-        KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         Tempor.n = KabDim.Ken
         Call DISP_KAB()
 

@@ -714,12 +714,11 @@ Public Class DrwKairisen
         Dim g As Graphics
         g = Me.CreateGraphics
         g.Clear(SystemColors.ActiveBorder)
-        ' Draws with the Kst/Ken in effect before this event. The new window set just below is
-        ' drawn on the next scroll, while the text boxes show the new Ken at once.
-        EachCalculation()
-        DrawEachGraph()
+        ' The window ends at the scrolled-to day, and is drawn before the text boxes show it.
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        EachCalculation()
+        DrawEachGraph()
 
         n = Ken
         DISP_KAB()

@@ -454,9 +454,9 @@ Public Class DrwMACD
         ' redrawn.
         MyGrphics1.Clear(SystemColors.ActiveBorder)
 
-        MyGraph()
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        MyGraph()
         n = Ken
         DISP_KAB()
     End Sub

@@ -375,9 +375,9 @@ L1:
         Dim s As System.Drawing.Graphics = Me.CreateGraphics
 
         s.Clear(SystemColors.ActiveBorder)
-        Call MyGraph()
-
         Ken = e.NewValue : Kst = Ken - Ndsp + 1
+
+        Call MyGraph()
         n = Ken
         Call DISP_KAB()
     End Sub

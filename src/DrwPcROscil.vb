@@ -493,14 +493,14 @@ Public Class DrwPcROscil
 
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim G As Graphics = Me.CreateGraphics
-        ' The chart is drawn straight onto the form through CreateGraphics and is not redrawn by
-        ' Paint, so it is cleared here before MyGraph draws over the same surface.
+        ' The chart is drawn straight onto the form through CreateGraphics, so it is cleared here
+        ' before MyGraph draws over the same surface.
         G.Clear(SystemColors.ActiveBorder)
-        MyGraph()
 
         ''Set Ken and Kst
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        MyGraph()
 
         n = Ken
         DISP_KAB()

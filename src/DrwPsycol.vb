@@ -428,9 +428,9 @@ Public Class DrwPsycol
 
         myGrD.Clear(SystemColors.ActiveBorder)
 
-        MyGraph()
-
         Ken = e.NewValue : Kst = Ken - Ndsp + 1
+
+        MyGraph()
 
         n = Ken
         DISP_KAB()

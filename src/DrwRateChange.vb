@@ -417,10 +417,10 @@ Public Class DrwRateChange
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim g As Graphics = Me.CreateGraphics
         g.Clear(System.Drawing.SystemColors.ActiveBorder)
-        Call MyGraph()
 
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        Call MyGraph()
         n = Ken
         Call DISP_KAB()
     End Sub

@@ -416,9 +416,9 @@ lblD999:
         g0 = CreateGraphics()
         g0.Clear(SystemColors.ActiveBorder)
 
-        Call MyGraph()
         Ken = e.NewValue
         Kst = Ken - Ndsp + 1
+        Call MyGraph()
         n = Ken
         Call DISP_KAB()
     End Sub

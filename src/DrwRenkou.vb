@@ -495,12 +495,13 @@ Public Class DrwRenkou
         ' Drawing goes straight to the form through CreateGraphics and is not kept, so the old
         ' chart must be cleared before redrawing.
         g.Clear(System.Drawing.SystemColors.ActiveBorder)
-        MyGraph()
         ' The highest value the scroll bar can reach is Maximum - LargeChange + 1, which is the
         ' Ren set in Load plus 31, so subtracting 31 maps the right end back to that last window.
-        Ren = e.NewValue - 31
+        ' Ren is taken down to a multiple of 10, so Rst is the 10k + 1 that XaxSec draws from.
+        Ren = 10 * ((e.NewValue - 31) \ 10)
         Rst = Ren - ndsp + 1
         If Ren < ndsp Then Ren = ndsp : Rst = 1
+        MyGraph()
         n = Ren
         DISP_KAB()
     End Sub

@@ -475,10 +475,11 @@ Public Class DrwShinohara
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim myGrph As Graphics = Me.CreateGraphics()
         ' Clear wipes everything drawn through CreateGraphics before the redraw.
-        myGrph.Clear(System.Drawing.SystemColors.ActiveBorder) : EachCalculation() : DrawEachGraph()
+        myGrph.Clear(System.Drawing.SystemColors.ActiveBorder)
         ' The scrollbar value is the last day of the window, and Kst follows so the window stays
         ' Ndsp days long.
-        KabDim.Ken = e.NewValue : KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1 : Tempor.n = KabDim.Ken : DISP_KAB()
+        KabDim.Ken = e.NewValue : KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
+        EachCalculation() : DrawEachGraph() : Tempor.n = KabDim.Ken : DISP_KAB()
     End Sub
     ''' <summary>
     ''' Handles the form's own mouse moves. Inside the band dy1..dy0 the x position picks a day.

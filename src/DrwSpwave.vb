@@ -532,6 +532,9 @@ Public Class DrwSpwave
         ' cleared before redrawing.
         g.Clear(SystemColors.ActiveBorder)
 
+        ' The scroll position is the last visible day.
+        KabDim.Ken = e.NewValue
+        KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
 
         '-----------------------------------------------------
         ' 座標寸法関連 -> 各グラフ
@@ -543,9 +546,6 @@ Public Class DrwSpwave
         '-----------------------------------------------------
         Call DrawEachGraph()
 
-        ' The scroll position is the last visible day.
-        KabDim.Ken = e.NewValue
-        KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         ' Set after DrawEachGraph, because the drawing code overwrites Tempor.n.
         Tempor.n = KabDim.Ken       '/* 1本分の表示 */
         DISP_KAB()

@@ -513,9 +513,9 @@ Public Class DrwStochastics
         ' Drawing made through CreateGraphics is not kept by the form, so the old chart is cleared
         ' before redrawing.
         g.Clear(System.Drawing.SystemColors.ActiveBorder)
+        KabDim.Ken = e.NewValue : KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         EachCalculation()
         DrawEachGraph()
-        KabDim.Ken = e.NewValue : KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
         Tempor.n = KabDim.Ken   'データ表示用
         DISP_KAB()
     End Sub

@@ -437,14 +437,15 @@ Public Class DrwKagiasi
         ' before redrawing.
         loc.Clear(System.Drawing.SystemColors.ActiveBorder)
 
-        MyGraph()
-        ' The last shown bar is the scroll value less 31; below Ndsp the first page is used.
-        Ren = e.NewValue - 31
+        ' The last shown bar is the scroll value less 31, taken down to a multiple of 10 so that
+        ' Rst is the 10k + 1 that XaxSec draws from; below Ndsp the first page is used.
+        Ren = 10 * ((e.NewValue - 31) \ 10)
         Rst = Ren - Ndsp + 1
         If Ren < Ndsp Then
             Ren = Ndsp
             Rst = 1
         End If
+        MyGraph()
         n = Ren
         DISP_KAB()
     End Sub
