@@ -140,7 +140,7 @@ Public Class DrwBollin
         MyGraph()
     End Sub
 
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         Ylen = 440
         Yrat = 1
         Trat = Yrat

@@ -131,7 +131,7 @@ Public Class DrwDirMov
 
     End Sub
 
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Call EachCalculation()
         Call DrawEachGraph()
 

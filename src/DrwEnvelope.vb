@@ -150,7 +150,7 @@ Public Class DrwEnvelope
         MyGraph()
 
     End Sub
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
 
         Ylen = 440
         Yrat = 1

@@ -110,7 +110,7 @@ Public Class DrwIchimoku
     ''' Ymin/Ymax/Yntv/Yfxp before drawing, because GraRosoku reads only the Y copies. SCALE4
     ''' overwrites Min/Max on every call.
     ''' </summary>
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
 
         '***** 描画準備 *****
         Call MNXALL()

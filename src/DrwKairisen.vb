@@ -165,7 +165,7 @@ Public Class DrwKairisen
     ''' <summary>
     ''' Draws the current Kst..Ken window and fills the text boxes for its last day.
     ''' </summary>
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         EachCalculation()
         DrawEachGraph()
 
@@ -267,8 +267,8 @@ Public Class DrwKairisen
         Max = Ntv * Int(Max / Ntv + 0.9999)
     End Sub
     ''' <summary>
-    ''' Drawn through CreateGraphics, not Paint, so a repaint of the form wipes it until the next
-    ''' MyGraph or scroll.
+    ''' Drawn through CreateGraphics, which a repaint of the form wipes, so MyGraph handles Paint
+    ''' and draws it again.
     ''' </summary>
     Public Sub DrawEachGraph()
         Dim g As Graphics

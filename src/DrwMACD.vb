@@ -109,7 +109,7 @@ Public Class DrwMACD
 
         MyGraph()
     End Sub    ' 終
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         MNXKAB()
         SCALE4()
         ' SCALE4 works on the shared Min, Max, Ntv and Fxp, so each panel's results must be copied

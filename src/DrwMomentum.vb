@@ -118,7 +118,7 @@ Public Class DrwMomentum
         HScrollBar1.Value = KabDim.Nkab
         MyGraph()
     End Sub
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         ' The 450-pixel plot is split 2:1, so Yunt is 150. Prices get 300 pixels and momentum gets
         ' 150.
         Ylen = 450
@@ -415,12 +415,13 @@ Public Class DrwMomentum
     End Sub
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim gr As System.Drawing.Graphics = Me.CreateGraphics()
-        ' Everything is drawn on the form through CreateGraphics, outside Paint, so the old chart
-        ' must be cleared before drawing again. Any repaint of the window also erases the chart.
+        ' Everything is drawn on the form through CreateGraphics, so the old chart must be cleared
+        ' before drawing again. A repaint of the window erases the chart, and MyGraph, which
+        ' handles Paint, draws it again.
         gr.Clear(SystemColors.ActiveBorder)
-        MyGraph()
         KabDim.Ken = e.NewValue
         KabDim.Kst = KabDim.Ken - KabDim.Ndsp + 1
+        MyGraph()
         Tempor.n = KabDim.Ken
         DISP_KAB()
     End Sub

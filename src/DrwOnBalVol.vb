@@ -101,7 +101,7 @@ Public Class DrwOnBalVol
         MyGraph()
     End Sub
 
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 450
         ' Price gets 2 of 3 parts of Ylen. Yunt = 450 / 3 = 150, so candles use the top 300 px and
         ' OBV the bottom 150.

@@ -128,7 +128,7 @@ Public Class DrwParabo
 
     End Sub
 
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
 
         Ylen = 440
         Yrat = 1

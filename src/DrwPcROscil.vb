@@ -106,7 +106,7 @@ Public Class DrwPcROscil
 
     '*** Sub Mygraph:graph each Stock in HScrollBar1 *******************
 
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         'set the position of "Yt"-unit and "Zt"-unit on the picturebox (using constant ratio)
         Ylen = 450
         Yrat = 2

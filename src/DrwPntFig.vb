@@ -148,7 +148,7 @@ Public Class DrwPntFig
     ''' Order matters: range, scale, frame, X axis (which clears the form), Y axis, columns, then
     ''' pattern marks drawn on top.
     ''' </summary>
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 400
         MnxPnt()
         ' Forces a span of at least 60 boxes, so a flat or empty range still has height and WSCOEF

@@ -133,7 +133,7 @@ Public Class DrwPsycol
 
         MyGraph()
     End Sub
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 450
 
         ' The 450 px plot is split 4:1, so Yunt is 90. The price pane takes 360 px and the

@@ -144,7 +144,7 @@ Public Class DrwRateChange
     ''' This draws straight onto the form with CreateGraphics, so the chart is not restored when
     ''' Windows repaints the form.
     ''' </summary>
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         Ylen = 450
         Yrat = 2
         '              Ｙ軸の表示比率

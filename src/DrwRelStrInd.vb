@@ -162,7 +162,7 @@ Public Class DrwRelStrInd
         Call MyGraph()
     End Sub
 
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         Ylen = 450
 
         '' 描画モードの設定

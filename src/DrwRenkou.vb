@@ -203,7 +203,7 @@ Public Class DrwRenkou
 
     ' --------------
 
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
 
         Ylen = 400
 

@@ -132,7 +132,7 @@ Public Class DrwRnkCorInd
         HScrollBar1.Value = KabDim.Nkab
         Call MyGraph()
     End Sub
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 440
         '----- First Graph : 1 株 2 出来高 Y-ratio
         NumGra.Yrat = 3

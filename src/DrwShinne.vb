@@ -148,7 +148,7 @@ Public Class DrwShinne
         ' Add the HScrollBar to the Form.
         Controls.Add(ScrollBar2)
     End Sub
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 400
         MNXSIN()
         i = Min
@@ -341,8 +341,8 @@ Public Class DrwShinne
     Private Sub HScrollBar1_Scroll_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim G As Graphics = Me.CreateGraphics
 
-        ' Drawing goes straight to the form through CreateGraphics, not through Paint, so the old
-        ' page has to be wiped before redrawing.
+        ' Drawing goes straight to the form through CreateGraphics, so the old page has to be
+        ' wiped before redrawing.
         G.Clear(System.Drawing.SystemColors.ActiveBorder)    ' 全消去
         Ren = e.NewValue
         ' Snaps the page end up to a multiple of 10. NewValue 237 gives Ren 240 and Rst 141;

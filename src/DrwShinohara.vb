@@ -158,7 +158,7 @@ Public Class DrwShinohara
     ''' Axis ranges must be computed before drawing. Afterwards the boxes show the last day of the
     ''' window.
     ''' </summary>
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         EachCalculation()
         DrawEachGraph()
         Tempor.n = KabDim.Ken : DISP_KAB()

@@ -169,7 +169,7 @@ Public Class DrwSpwave
 
 
 #Region "Realtime_Calculateメソッド"
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
 
         ' 各グラフの計算
         ' グラフの描画

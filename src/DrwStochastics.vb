@@ -95,7 +95,7 @@ Public Class DrwStochastics
 
     End Sub
 
-    Sub MyGraph()
+    Sub MyGraph() Handles MyBase.Paint
         ' Drawing reads Ymin, Zmin, Wmin and their steps, so the calculation must run first.
         EachCalculation()
         DrawEachGraph()

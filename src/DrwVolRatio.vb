@@ -159,7 +159,7 @@ Public Class DrwVolRatio
     ''' <summary>
     ''' Scales are computed before drawing, and the last bar's values are shown after.
     ''' </summary>
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         '
         EachCalculation()
         '計算結果をもとにグラフを描く
@@ -773,8 +773,8 @@ Public Class DrwVolRatio
         '
         'グラフの表示をクリアーする
         Dim dc As Graphics = Me.CreateGraphics
-        ' Drawing goes through CreateGraphics, which the form does not repeat on repaint. The
-        ' chart is drawn only at load and on scroll, and this Clear wipes the old one first.
+        ' Drawing goes through CreateGraphics, so this Clear wipes the old chart first. MyGraph
+        ' handles Paint, so a repaint draws the chart again.
         dc.Clear(SystemColors.ActiveBorder)
         'グラフへの表示範囲：表示データの終わりと初め
         KabDim.Ken = e.NewValue

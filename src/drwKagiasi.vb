@@ -150,7 +150,7 @@ Public Class DrwKagiasi
         Me.Controls.Add(hScroll)
     End Sub
 
-    Public Sub MyGraph()
+    Public Sub MyGraph() Handles MyBase.Paint
         Ylen = 400
         If Ken > Ndsp Then Kst = Ken - Ndsp + 1
         MnxKgi()
