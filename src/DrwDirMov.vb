@@ -403,7 +403,7 @@ Public Class DrwDirMov
         Dx = 5.0!
         Dy = Ys0 - Ys1
 
-        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = PB2top + Ahgt
+        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = Ahgt
 
         ' Mo0 starts at 0, so the first day in the window always gets a month line and the year
         ' label.

@@ -307,7 +307,7 @@ Public Class DrwIchimoku
         DrwAxe.Dy = DrwGra.Ys0 - DrwGra.Ys1
         Tempor.dx0 = DrwGra.Xs0 : Tempor.dx1 = DrwGra.Xs1
         Tempor.dy1 = DrwAxe.Atop
-        Tempor.dy0 = PBsize.PB2top + DrwAxe.Ahgt
+        Tempor.dy0 = DrwAxe.Ahgt
         ' Pixels per day. The x range Kst−1..Ken+1 spans Ndsp+1 intervals, so 755 / 151 = 5 px for
         ' the default 150 days. This must match Xtrn for the mouse lookup.
         Tempor.dlt = DrwAxe.Awid / (KabDim.Ndsp + 1)

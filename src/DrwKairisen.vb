@@ -354,7 +354,7 @@ Public Class DrwKairisen
         WSCOEF()
         Dx = 5
         Dy = Ys0 - Ys1
-        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = PB2top + Ahgt
+        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = Ahgt
         ' Yr0 = -1 and Mo0 = 0 force a month line and a year label on the first day of the window.
         Yr0 = -1:Mo0 = 0
         For Xw = Kst To Ken

@@ -181,7 +181,7 @@ Public Class DrwMACD
 
         Dx = 5 : Dy = Ys0 - Ys1
 
-        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = PB2top + Ahgt
+        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = Ahgt
 
         ' Dt holds a day as YYMMDD in one integer. Starting Yr0 at -1 and Mo0 at 0 forces a month
         ' line and a year label at the first day shown.

@@ -196,7 +196,7 @@ Public Class DrwMomentum
         Tempor.dx0 = DrwGra.Xs0
         Tempor.dx1 = DrwGra.Xs1
         Tempor.dy1 = DrwAxe.Atop
-        Tempor.dy0 = PB2top + DrwAxe.Ahgt
+        Tempor.dy0 = DrwAxe.Ahgt
         ' Starting Mo0 at 0 and Yr0 at -1 gives the first day a month line and a year label every
         ' time.
         Tempor.Yr0 = -1

@@ -165,7 +165,7 @@ L1:
         Dx = 5 : Dy = Ys0 - Ys1
 
         dx0 = CInt(Xs0) : dx1 = CInt(Xs1)
-        dy1 = CInt(Atop) : dy0 = CInt(PB2top + Ahgt)
+        dy1 = CInt(Atop) : dy0 = CInt(Ahgt)
 
         Yr0 = -1 : Mo0 = 0
 

@@ -430,7 +430,7 @@ Public Class DrwParabo
         dx0 = Xs0
         dx1 = Xs1
         dy1 = Atop
-        dy0 = PB2top + Ahgt
+        dy0 = Ahgt
 
         Yr0 = -1
         Mo0 = 0

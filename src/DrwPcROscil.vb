@@ -207,7 +207,7 @@ Public Class DrwPcROscil
         Tempor.dx0 = CInt(Xs0)
         Tempor.dx1 = CInt(Xs1)
         Tempor.dy1 = CInt(Atop)
-        Tempor.dy0 = PB2top + Ahgt
+        Tempor.dy0 = Ahgt
 
         ' yr0 = -1 and mo0 = 0 never match a real date, so the first bar always gets a month line
         ' and its year. Later years are printed only at their first month.

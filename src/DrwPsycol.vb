@@ -196,7 +196,7 @@ Public Class DrwPsycol
         Dx = 5 : Dy = Ys0 - Ys1
 
         dx0 = Xs0 : dx1 = Xs1
-        dy1 = Atop : dy0 = PB2top + Ahgt
+        dy1 = Atop : dy0 = Ahgt
 
         Yr0 = -1 : Mo0 = 0
         For Xw = Kst To Ken

@@ -218,7 +218,7 @@ Public Class DrwRateChange
         Dx = 5           '縦線のXメモリ（バー数単位)
         Dy = Ys0 - Ys1   '縦線の高さ
         dx0 = CInt(Xs0) : dx1 = CInt(Xs1)
-        dy1 = CInt(Atop) : dy0 = PB2top + Ahgt
+        dy1 = CInt(Atop) : dy0 = Ahgt
         ' Yr0 = -1 and Mo0 = 0 make the first bar always get a month line and a year label.
         Yr0 = -1 : Mo0 = 0
         Dim sti As Single = Kst : Dim edb As Single = Ken

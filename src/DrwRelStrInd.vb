@@ -230,7 +230,7 @@ Public Class DrwRelStrInd
 
         Dx = 5 : Dy = Ys0 - Ys1   '' (2) グリッドの描画
 
-        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = PB2top + Ahgt
+        dx0 = Xs0 : dx1 = Xs1 : dy1 = Atop : dy0 = Ahgt
         dlt = (dx1 - dx0) / (Ndsp + 1) : Yr0 = -1 : Mo0 = 0
 
         For Xw = Kst To Ken

@@ -243,7 +243,7 @@ Public Class DrwRnkCorInd
         dx0 = DrwGra.Xs0
         dx1 = DrwGra.Xs1
         dy1 = DrwAxe.Atop
-        dy0 = PB2top + DrwAxe.Ahgt
+        dy0 = DrwAxe.Ahgt
 
         '------ Draw XAxis
         '       dimention change

@@ -287,7 +287,7 @@ Public Class DrwShinohara
         Dim myGrph As Graphics = Me.CreateGraphics()
         DrwGra.Xs0 = DrwAxe.Alft : DrwGra.Xs1 = DrwAxe.Alft + DrwAxe.Awid : DrwGra.Xw0 = KabDim.Kst - 1 : DrwGra.Xw1 = KabDim.Ken + 1 : DrwGra.Ys1 = DrwAxe.Atop : DrwGra.Yw0 = DrwGra.Ys0 : DrwGra.Yw1 = DrwGra.Ys1
         Call WSCOEF() : DrwAxe.Dx = 5 : DrwAxe.Dy = DrwGra.Ys0 - DrwGra.Ys1
-        Tempor.dx0 = DrwGra.Xs0 : Tempor.dx1 = DrwGra.Xs1 : Tempor.dy1 = DrwAxe.Atop : Tempor.dy0 = PBsize.PB2top + DrwAxe.Ahgt
+        Tempor.dx0 = DrwGra.Xs0 : Tempor.dx1 = DrwGra.Xs1 : Tempor.dy1 = DrwAxe.Atop : Tempor.dy0 = DrwAxe.Ahgt
         ' Yr0 = -1 and Mo0 = 0 make the first day of the window always get a month line and a year
         ' label. After that, a line marks each change of month and a label each change of year.
         Tempor.Yr0 = -1 : Tempor.Mo0 = 0

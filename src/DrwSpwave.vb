@@ -445,7 +445,7 @@ Public Class DrwSpwave
         Tempor.dx0 = DrwGra.Xs0
         Tempor.dx1 = DrwGra.Xs1
         Tempor.dy1 = DrwAxe.Atop
-        Tempor.dy0 = PB2top + DrwAxe.Ahgt
+        Tempor.dy0 = DrwAxe.Ahgt
         ' Yr0 = -1 and Mo0 = 0 match no real year or month, so the first day always draws a month
         ' line with its year.
         Tempor.Yr0 = -1

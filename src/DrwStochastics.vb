@@ -227,7 +227,7 @@ Public Class DrwStochastics
 
         '日付表示
         Tempor.dx0 = DrwGra.Xs0 : Tempor.dx1 = DrwGra.Xs1
-        Tempor.dy1 = DrwAxe.Atop : Tempor.dy0 = PBsize.PB2top + DrwAxe.Ahgt
+        Tempor.dy1 = DrwAxe.Atop : Tempor.dy0 = DrwAxe.Ahgt
         ' dlt and dx0, dx1, dy0, dy1 are the per-day step and the hit area that the mouse handler
         ' reads back.
         Tempor.dlt = (Tempor.dx1 - Tempor.dx0) / (KabDim.Ndsp + 1)

@@ -406,7 +406,7 @@ Public Class DrwVolRatio
         Tempor.dx0 = DrwGra.Xs0
         Tempor.dx1 = DrwGra.Xs1
         Tempor.dy1 = DrwAxe.Atop
-        Tempor.dy0 = PBsize.PB2top + DrwAxe.Ahgt
+        Tempor.dy0 = DrwAxe.Ahgt
         '
         '#########################################################################################
         'ｘ軸とその目盛
