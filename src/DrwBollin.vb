@@ -204,14 +204,14 @@ L1:
         Next
     End Sub
     Sub SCALE4()
-        Dim n As Integer
+        Dim n As Single
 
         n = (Max - Min) / 20
         ' Power of ten at or below a twentieth of the range. Example: Max 1870, Min 1170 gives n =
-        ' 35 and TIC = 10; n / TIC = 3.5 is stored as the Integer 4, so TIC becomes 20 and Ntv
-        ' 100.
+        ' 35 and TIC = 10; n / TIC = 3.5 is rounded to 4, so TIC becomes 20 and Ntv 100. A range
+        ' of a few yen gets a step below 1.
         TIC = 10 ^ Int(Math.Log(n) / Math.Log(10.0))
-        n = n / TIC
+        n = CInt(n / TIC)
         If n >= 5 Then : TIC = 5.0 * TIC
         ElseIf n >= 2 Then : TIC = 2.0 * TIC
         End If

@@ -412,12 +412,12 @@ Public Class DrwEnvelope
         Next
     End Sub
     Public Sub SCALE4()
-        Dim NTU As Integer
+        Dim NTU As Single
         ' Ｙ軸の目盛を計算
         NTU = (Max - Min) / 20 '  then目盛り数を4から20に変更　060827
 
         TIC = 10 ^ Int(Math.Log(NTU) / Math.Log(10))
-        NTU = NTU / TIC
+        NTU = CInt(NTU / TIC)
         If NTU >= 5 Then
             TIC = 5 * TIC
         ElseIf NTU >= 2 Then

@@ -167,6 +167,9 @@ Public Class DrwMomentum
                 If DrwAxe.Max < Tempor.Mom(Tempor.i) Then DrwAxe.Max = Tempor.Mom(Tempor.i)
             End If
         Next
+        ' A flat momentum, as on a steady trend, leaves SCALE4 no range; one yen either side of
+        ' it keeps the line inside its panel.
+        If DrwAxe.Min = DrwAxe.Max Then DrwAxe.Min = DrwAxe.Min - 1 : DrwAxe.Max = DrwAxe.Max + 1
     End Sub
     Sub GraWhole()                          'ＰＢ＃２全体の枠サイズセット
         ' Ax1 and Awid hold the width, and Ay0 and Ahgt hold the bottom edge, not a right edge or
@@ -370,13 +373,13 @@ Public Class DrwMomentum
     End Sub
     ''' <summary>
     ''' Picks a gridline step of 5 ticks, then rounds Min down and Max up to that step. Min 812 and
-    ''' Max 1234 give ret 21, TIC 20, Ntv 100, Min 800 and Max 1300.
+    ''' Max 1234 give ret 21.1, TIC 20, Ntv 100, Min 800 and Max 1300.
     ''' </summary>
     Sub SCALE4()                            '各軸の目盛の準備
-        Dim ret As Integer
+        Dim ret As Single
         ret = (DrwAxe.Max - DrwAxe.Min) / 20
         DrwAxe.TIC = 10 ^ Int(Math.Log(ret) / Math.Log(10))
-        ret = ret / DrwAxe.TIC
+        ret = CInt(ret / DrwAxe.TIC)
         If ret >= 5 Then
             DrwAxe.TIC = 5 * DrwAxe.TIC
         ElseIf ret >= 2 Then

@@ -323,12 +323,12 @@ L1:
         Ys = Ys0 + (Yw - Yw0) * Ytrn
     End Sub
     Public Sub SCALE4()
-        Dim tch As Integer
+        Dim tch As Single
 
         ' Picks a grid step of 1, 2 or 5 times a power of ten from a twentieth of the range, then
-        ' widens Min and Max to multiples of it. Example: 812..1530 gives tch 36, TIC 10 then 20,
+        ' widens Min and Max to multiples of it. Example: 812..1530 gives tch 35.9, TIC 10 then 20,
         ' Ntv 100 and a range of 800..1600.
-        tch = CInt((Max - Min) / 20)
+        tch = CSng((Max - Min) / 20)
         TIC = CSng(10 ^ Int(Math.Log(tch) / Math.Log(10)))
         tch = CInt(tch / TIC)
         If tch >= 5 Then

@@ -372,11 +372,11 @@ Public Class DrwParabo
         Max = -Min
 
         For i = Kst To Ken
+            If Max < Hi(i) Then Max = Hi(i)
+            If Min > Lo(i) Then Min = Lo(i)
             If Sar(i) <> -9999 Then
                 If Max < Sar(i) Then Max = Sar(i)
-                If Max < Hi(i) Then Max = Hi(i)
                 If Min > Sar(i) Then Min = Sar(i)
-                If Min > Lo(i) Then Min = Lo(i)
             End If
         Next
 
@@ -384,12 +384,12 @@ Public Class DrwParabo
 
     Public Sub SCALE4()
 
-        Dim Dv As Integer
+        Dim Dv As Single
         ' For example, Max 1500 and Min 1000 give Dv 25 and TIC 10. Then Dv becomes 2 (2.5 rounds
         ' to even), TIC 20, Ntv 100, and the scale is 1000..1500.
         Dv = (Max - Min) / 20
         TIC = 10 ^ Microsoft.VisualBasic.Int(Math.Log(Dv) / Math.Log(10))
-        Dv = Dv / TIC
+        Dv = CInt(Dv / TIC)
         If Dv >= 5 Then
             TIC = 5 * TIC
         ElseIf Dv >= 2 Then

@@ -170,6 +170,8 @@ Public Class DrwPcROscil
                 If Max < Pcr(i) Then Max = Pcr(i)	'set Max the biggher one of Pcr(i) or Max
             End If
         Next
+        ' With no %R value in the window, or one flat value, the full -100 to 0 scale is used.
+        If Min >= Max Then Min = -100 : Max = 0
     End Sub
 
     '*** Sub GraWhole:set location of "Ayt,Azt",realization only one time ***
@@ -431,15 +433,14 @@ Public Class DrwPcROscil
     '*** Sub SCALE4:set Min,Max withing Ntv,set Ntv for KabDim() *************************
 
     Sub SCALE4()
-        Dim H As Integer
+        Dim H As Single
         ''
         H = (Max - Min) / 20					'each length of unit	
-        ' H is an Integer, so (Max - Min) / 20 is rounded, and the range must be wide enough that
-        ' H is not 0 before Math.Log. For example, Max - Min = 1000 gives H = 50 and TIC = 10,
-        ' then H = 5, so TIC becomes 50 and Ntv 250. A %R range of -100 to 0 gives H = 5 and TIC =
-        ' 1, then TIC 5 and Ntv 25.
+        ' The range must be above 0 for Math.Log. For example, Max - Min = 1000 gives H = 50 and
+        ' TIC = 10, then H = 5, so TIC becomes 50 and Ntv 250. A %R range of -100 to 0 gives H = 5
+        ' and TIC = 1, then TIC 5 and Ntv 25.
         TIC = 10 ^ Int(Math.Log(H) / Math.Log(10))	'locate "Tic" within 10~100
-        H = H / TIC
+        H = CInt(H / TIC)
         If H >= 5 Then				    	'when H is over 5
             TIC = 5 * TIC							'new "Tic" will be 5 times bigger
         ElseIf H >= 2 Then						'(and) when H is 2-5

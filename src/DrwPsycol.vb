@@ -376,7 +376,7 @@ Public Class DrwPsycol
     ''' least 10 for Z to be positive before the logarithm.
     ''' </summary>
     Public Sub SCALE4()
-        Dim Z As Integer
+        Dim Z As Single
 
         Z = (Max - Min) / 20
         TIC = 10 ^ Int(Math.Log(Z) / Math.Log(10))

@@ -366,11 +366,11 @@ lblD999:
     End Sub
     '' MIN-MAXから軸（TIC)を求める
     Sub SCALE4()
-        Dim m As Integer
-        ' m is an Integer, so a twentieth of the range is rounded. With Min 800 and Max 1200, m is
-        ' 20, TIC becomes 10, then 20, and Ntv becomes 100.
+        Dim m As Single
+        ' m is a twentieth of the range. With Min 800 and Max 1200, m is 20, TIC becomes 10, then
+        ' 20, and Ntv becomes 100.
         m = (Max - Min) / 20
-        TIC = 10 ^ Int(Math.Log(m) / Math.Log(10)) : m = m / TIC
+        TIC = 10 ^ Int(Math.Log(m) / Math.Log(10)) : m = CInt(m / TIC)
         If m >= 5 Then
             TIC = 5 * TIC
         ElseIf m >= 2 Then

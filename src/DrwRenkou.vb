@@ -428,9 +428,9 @@ Public Class DrwRenkou
             If Max < Upp(i) Then Max = Upp(i)
         Next i
 
-        ' Equal extremes would give a zero Y span, which WSCOEF cannot divide by; 0 to 100 keeps
-        ' the scale usable.
-        If Min = Max Then Min = 0 : Max = 100
+        ' Equal extremes would give a zero Y span, which WSCOEF cannot divide by, and with no
+        ' brick at all Min stays above Max; 0 to 100 keeps the scale usable.
+        If Min >= Max Then Min = 0 : Max = 100
 
     End Sub
 
@@ -438,9 +438,9 @@ Public Class DrwRenkou
 
         ' Picks a step of 1, 2 or 5 times a power of ten near a twentieth of the range, and labels
         ' every fifth step. A range of 900 gives m = 45 and TIC = 10, then m = 4 after rounding,
-        ' so TIC = 20 and Ntv = 100. The range must be at least 10 so m is positive for the
+        ' so TIC = 20 and Ntv = 100. The range must be above 0 so m is positive for the
         ' logarithm.
-        Dim m As Integer = CInt((Max - Min) / 20)
+        Dim m As Single = CSng((Max - Min) / 20)
         TIC = CSng(10 ^ Int(Math.Log(m) / Math.Log(10)))
 
         m = CInt(m / TIC)

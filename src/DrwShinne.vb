@@ -132,9 +132,9 @@ Public Class DrwShinne
             HScrollBar1.Maximum = Tdsp + Ndsp
         End If
         HScrollBar1.Minimum = 10
-        ' Value must lie between Minimum (10) and Maximum, so this needs Nsin of at least 10; Tdsp
-        ' is never below Nsin, so the upper bound holds.
-        HScrollBar1.Value = Nsin
+        ' Value must lie between Minimum (10) and Maximum. Tdsp, the page end that the scroll
+        ' handler makes of Nsin, is at least 10 even for fewer lines, and never above Maximum.
+        HScrollBar1.Value = Tdsp
         HScrollBar1.LargeChange = Ndsp
         HScrollBar1.SmallChange = 10
 
@@ -178,14 +178,13 @@ Public Class DrwShinne
         Next i
     End Sub
     Public Sub SCALE4()
-        Dim Njam As Integer
-        ' Njam is an Integer, so the quotient is rounded. Max - Min must exceed 10 so that Njam is
-        ' at least 1 and Log stays finite.
+        Dim Njam As Single
+        ' Max - Min must be above 0 so that Log stays finite.
         Njam = (Max - Min) / 20
         ' Worked case: a range of 2400 gives Njam 120 and TIC 100. Njam then becomes 1, so TIC
         ' stays 100 and Ntv is 500.
         TIC = 10 ^ Int(Math.Log(Njam) / Math.Log(10))
-        Njam = Njam / TIC
+        Njam = CInt(Njam / TIC)
         If Njam >= 5 Then
             TIC = 5 * TIC
         Else

@@ -321,11 +321,13 @@ Public Class DrwSpwave
     ''' <summary>
     ''' SCALE4 turns the shared Min and Max into a tick step Ntv on a 1-2-5 ladder, a decimal count
     ''' Fxp, and bounds widened to whole steps. Example: Min 812 and Max 1430 give t = 30.9, TIC 10
-    ''' then 20, Ntv 100, Fxp 0, and bounds 800..1500. Max must exceed Min, or the logarithm of zero
-    ''' breaks the step.
+    ''' then 20, Ntv 100, Fxp 0, and bounds 800..1500. The logarithm needs Max above Min: a window
+    ''' with no value gets 0..100, and one flat value a unit either side of it.
     ''' </summary>
     Public Sub SCALE4()
 
+        If DrwAxe.Min > DrwAxe.Max Then DrwAxe.Min = 0 : DrwAxe.Max = 100
+        If DrwAxe.Min = DrwAxe.Max Then DrwAxe.Min = DrwAxe.Min - 1 : DrwAxe.Max = DrwAxe.Max + 1
         Tempor.t = (DrwAxe.Max - DrwAxe.Min) / 20
 
         DrwAxe.TIC = Math.Pow(10, Int(Math.Log(Tempor.t) / Math.Log(10)))

@@ -79,7 +79,7 @@ Public Class TestType
         Label1.Left = Lbl1lft
         Label1.Width = Lbl1wid
         Label1.Top = Lbl1top
-        Label1.Height = Lbl2hgt
+        Label1.Height = Lbl1hgt
         Label2.Left = Lbl2lft
         Label2.Width = Lbl2wid
         Label2.Top = Lbl2top
@@ -97,7 +97,7 @@ Public Class TestType
         Label1.Left = Lbl1lft
         Label1.Width = Lbl1wid
         Label1.Top = Lbl1top
-        Label1.Height = Lbl2hgt
+        Label1.Height = Lbl1hgt
         Label2.Left = Lbl2lft
         Label2.Width = Lbl2wid
         Label2.Top = Lbl2top

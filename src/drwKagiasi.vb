@@ -287,6 +287,11 @@ Public Class DrwKagiasi
         If Ren > Kst + Ndsp Then
             Ren = Kst + Ndsp
         End If
+        ' Ren may be rounded past the last bar, so only bars that exist are drawn.
+        Dim JRen As Integer = Ren
+        If JRen > Nkgi Then
+            JRen = Nkgi
+        End If
 
         Xs0 = Alft
         Xs1 = Alft + Awid
@@ -298,7 +303,7 @@ Public Class DrwKagiasi
         Yw1 = Ymax
         WSCOEF()
 
-        For i = Rst To Ren
+        For i = Rst To JRen
             Xw = i  ' 始点の座標を計算
             Yw = Low(i)
             WLDSCR()
@@ -380,21 +385,21 @@ Public Class DrwKagiasi
                 Max = Upp(i)
             End If
         Next
-        ' A flat range leaves no height to scale, so a fixed 0 to 100 is used.
-        If Min = Max Then
+        ' A flat range, or no bar at all, leaves no height to scale, so a fixed 0 to 100 is used.
+        If Min >= Max Then
             Min = 0
             Max = 100
         End If
     End Sub
 
     Public Sub SCALE4()
-        Dim Nw As Integer
+        Dim Nw As Single
         '目盛線の値を設定する
         Nw = (Max - Min) / 20
-        ' Picks a tick step of 1, 2 or 5 times a power of ten. Nw is an Integer, so each division
-        ' rounds: a span of 930 gives Nw 46, TIC 10, then Nw 5, so TIC becomes 50 and Ntv 250.
+        ' Picks a tick step of 1, 2 or 5 times a power of ten. The second division rounds: a span
+        ' of 930 gives Nw 46.5, TIC 10, then Nw 5, so TIC becomes 50 and Ntv 250.
         TIC = 10 ^ (Int(Math.Log(Nw) / Math.Log(10)))
-        Nw = Nw / TIC
+        Nw = CInt(Nw / TIC)
         If (Nw >= 5) Then
             TIC = 5 * TIC
         ElseIf Nw >= 2 Then
