@@ -91,6 +91,16 @@ Public Module Drive
             form, {New MouseEventArgs(MouseButtons.None, 0, x, y, 0)})
     End Sub
 
+    ''' <summary>
+    ''' Drags the chart's scroll thumb to value: the Scroll event that each move of a drag fires
+    ''' before the mouse is let go.
+    ''' </summary>
+    Public Sub Drag(ByVal chart As Form, ByVal value As Integer)
+        Dim bar = CType(chart.Controls("HScrollBar1"), ScrollBar)
+        GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(
+            bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, bar.Value, value)})
+    End Sub
+
     ''' <summary>The text of a chart's box.</summary>
     Public Function Box(ByVal form As Form, ByVal k As Integer) As String
         Return form.Controls("TextBox" & k).Text.Trim()

@@ -52,6 +52,9 @@ Public Class LineChartTests
         arrow("SmallIncrement")
         ' The drawing (Kst to Ken) stops at the last brick.
         Assert.Equal({61, 160, 61, 159}, {Tempor.Rst, Tempor.Ren, KabDim.Kst, KabDim.Ken})
+        ' A drag to 175 draws bricks 41 to 140 on the axis of the grid, which ends at 141.
+        Drag(chart, 175)
+        Assert.Equal({41, 140, 141}, {Tempor.Rst, Tempor.Ren, DrwGra.Xw1})
     End Sub
 
     <Fact>
@@ -84,6 +87,18 @@ Public Class LineChartTests
         Assert.Equal(New Single() {1000, 1050, 0, 4, 1010, 1050, 1, 7, 1010, 1040, 0, 9}, Lines(3))
         Assert.Equal("3", Box(chart, 7))
         Assert.Equal("1040", Box(chart, 10))
+    End Sub
+
+    <Fact>
+    Public Sub KagiDragDrawsThePageOfItsGridInItsScale()
+        ' A line a day from day 2, between 2000 and 2040 but for lines 31 to 36, which reach 3040.
+        WriteStock(Enumerable.Range(1, 160).Select(Function(d) CSng(If(d >= 32 And d <= 36, 3000, 2000) + If(d Mod 2 = 0, 40, 0))).ToArray())
+        Dim chart = OpenChart(New SelKagiasi, "30")
+        Drag(chart, 170)
+
+        Assert.Equal(3040, Tempor.Upp(31))
+        Assert.Equal({31, 130}, {Tempor.Rst, Tempor.Ren})
+        Assert.InRange(Tempor.Upp(31), DrwAxe.Ymin, DrwAxe.Ymax)
     End Sub
 
 End Class

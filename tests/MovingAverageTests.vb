@@ -123,4 +123,13 @@ Public Class MovingAverageTests
         Assert.Equal({1, 20, 160}, SPWave.Imnx.Skip(1))
     End Sub
 
+    <Fact>
+    Public Sub SpwaveOfAFlatStockKeepsItsPanels()
+        ' The close stays at 1000: the SP wave and the market momentum stay at 0.
+        WriteStock(Enumerable.Repeat(1000!, 160).ToArray(), Enumerable.Repeat(1005!, 160).ToArray(), Enumerable.Repeat(995!, 160).ToArray())
+        OpenChart(New SelSpwave, "25", "75", "5")
+
+        Assert.Equal({-1, 1, -1, 1}, {DrwAxe.Wmin, DrwAxe.Wmax, DrwAxe.Umin, DrwAxe.Umax})
+    End Sub
+
 End Class

@@ -39,6 +39,15 @@ Public Class OscillatorTests
     End Sub
 
     <Fact>
+    Public Sub MomentumOfASteadyRiseKeepsItsPanel()
+        ' Every momentum is 100: the panel spans a yen either side of it.
+        WriteStock(Line(160, 1000, 10))
+        OpenChart(New SelMomentum, "10")
+
+        Assert.Equal({99, 101}, {DrwAxe.Zmin, DrwAxe.Zmax})
+    End Sub
+
+    <Fact>
     Public Sub StochasticsOfASteadyRise()
         ' The close stands 85 yen above the 9-day low in a 90-yen range.
         WriteSteadyRise()

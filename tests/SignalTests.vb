@@ -51,6 +51,15 @@ Public Class SignalTests
     End Sub
 
     <Fact>
+    Public Sub PercentRPanelWithoutAValueSpansTheWholeScale()
+        ' A 161-day %R on 160 days has no value.
+        WriteZigzag()
+        OpenChart(New SelPcROscil, "161")
+
+        Assert.Equal({-100, 0}, {DrwAxe.Zmin, DrwAxe.Zmax})
+    End Sub
+
+    <Fact>
     Public Sub PsychologicalLineOfAlternatingDays()
         WriteAlternatingDays()
         Dim chart = OpenChart(New SelPsycol, "12")
