@@ -225,8 +225,8 @@ Public Class DrwPntFig
 
     Public Sub XaxSec()
         Dim MyPen As Graphics
-        ' Drawing through CreateGraphics is not kept. Any repaint of the form erases the chart
-        ' until MyGraph runs again.
+        ' Drawing through CreateGraphics is not kept. Any repaint of the form erases the chart,
+        ' and MyGraph, which handles Paint, draws it again.
         MyPen = Me.CreateGraphics()
         MyPen.Clear(System.Drawing.SystemColors.ActiveBorder)
         Xs0 = Ax0

@@ -371,9 +371,9 @@ Public Class DrwPsycol
     End Sub
     ''' <summary>
     ''' Picks a round grid step. The tick is 1, 2 or 5 times a power of ten near one twentieth of
-    ''' the price range, and Ntv is five ticks. Example: Min 980, Max 1430 gives Z 22, TIC 10, then
-    ''' 20, so Ntv is 100 and the axis runs 900 to 1500. Z is an Integer, so the range must be at
-    ''' least 10 for Z to be positive before the logarithm.
+    ''' the price range, and Ntv is five ticks. Example: Min 980, Max 1430 gives Z 22.5, TIC 10,
+    ''' then 20, so Ntv is 100 and the axis runs 900 to 1500. The range must be above 0 for Z to be
+    ''' positive before the logarithm.
     ''' </summary>
     Public Sub SCALE4()
         Dim Z As Single

@@ -141,8 +141,8 @@ Public Class DrwRateChange
     End Sub
     
     ''' <summary>
-    ''' This draws straight onto the form with CreateGraphics, so the chart is not restored when
-    ''' Windows repaints the form.
+    ''' This draws straight onto the form with CreateGraphics, which a repaint of the form wipes,
+    ''' so it handles Paint and draws the chart again.
     ''' </summary>
     Sub MyGraph() Handles MyBase.Paint
         Ylen = 450

@@ -53,10 +53,10 @@ Public Class ChartWindowTests
     <Fact>
     Public Sub EveryChartIsDrawnAgainWhenUncovered()
         Dim blank As New List(Of String)
-        Dim charts = DayCharts().Concat({New SelRenkou, New SelShinne, New SelKagiasi})
+        Dim charts = DayCharts().Concat({New SelPntFig, New SelRenkou, New SelShinne, New SelKagiasi})
         For Each dialog In charts
             WriteZigzag()
-            Dim chart = OpenChart(dialog)
+            Dim chart = If(TypeOf dialog Is SelPntFig, OpenPntFig(1), OpenChart(dialog))
             If Not FrameAfterRepaint(chart) Then blank.Add(chart.Name)
             CloseAll()
         Next
@@ -75,7 +75,7 @@ Public Class ChartWindowTests
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Threading.Thread.Sleep(200)
-        Dim p = chart.PointToScreen(New Point(CInt(DrwAxe.Alft) - 1, CInt(DrwAxe.Atop) + 40))
+        Dim p = chart.PointToScreen(New Point(CInt(DrwAxe.Ax0) - 1, CInt(DrwAxe.Ay1) + 40))
         Using bmp As New Bitmap(3, 100), g = Graphics.FromImage(bmp)
             g.CopyFromScreen(p, Point.Empty, bmp.Size)
             Dim black = 0

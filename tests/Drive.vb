@@ -80,6 +80,19 @@ Public Module Drive
         Return Application.OpenForms.Cast(Of Form).Last()
     End Function
 
+    ''' <summary>Goes through SelPntFig, TestType with the given pattern type and Meigara.</summary>
+    Public Function OpenPntFig(ByVal type As Integer) As DrwPntFig
+        Dim dialog As New SelPntFig
+        dialog.Show()
+        Click(dialog)
+        Dim chooser = Application.OpenForms.OfType(Of TestType).Single()
+        CType(chooser.Controls.Find("RadioButton" & type, True)(0), RadioButton).Checked = True
+        Click(chooser)
+        chooser.Close()
+        Click(Application.OpenForms.OfType(Of Meigara).Single())
+        Return Application.OpenForms.OfType(Of DrwPntFig).Single()
+    End Function
+
     Public Sub Click(ByVal form As Form)
         CType(form.Controls("Button1"), Button).PerformClick()
         Application.DoEvents()

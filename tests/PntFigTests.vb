@@ -27,19 +27,6 @@ Public Class PntFigTests
         WriteStock(closes.ToArray())
     End Sub
 
-    ''' <summary>Goes through SelPntFig, TestType with the given pattern type and Meigara.</summary>
-    Private Shared Function OpenPntFig(ByVal type As Integer) As DrwPntFig
-        Dim dialog As New SelPntFig
-        dialog.Show()
-        Click(dialog)
-        Dim chooser = Application.OpenForms.OfType(Of TestType).Single()
-        CType(chooser.Controls.Find("RadioButton" & type, True)(0), RadioButton).Checked = True
-        Click(chooser)
-        chooser.Close()
-        Click(Application.OpenForms.OfType(Of Meigara).Single())
-        Return Application.OpenForms.OfType(Of DrwPntFig).Single()
-    End Function
-
     ''' <summary>
     ''' Whether the chart shows a buy mark (a red square) on the box of column m whose top is
     ''' price, or a sell mark (a filled blue circle) on the box whose top is price.
