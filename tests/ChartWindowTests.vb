@@ -32,12 +32,14 @@ Public Class ChartWindowTests
 
     <Fact>
     Public Sub EveryChartDrawsAStockOfAFewYen()
-        ' Closes of 50 to 54 yen, each day's high a yen above and low a yen below.
+        ' Closes of 50 to 54 yen, each day's high a yen above and low a yen below: 10-yen bricks
+        ' and 30-yen Kagi turns make none at all.
         Dim closes = Enumerable.Range(1, 160).Select(Function(d) CSng(50 + (d * d Mod 11) \ 2)).ToArray()
         Dim failed As New List(Of String)
         Dim charts = DayCharts().Select(Function(f) Tuple.Create(f, New String() {})).Concat({
             Tuple.Create(CType(New SelRenkou, Form), {"1"}), Tuple.Create(CType(New SelShinne, Form), {"3"}),
-            Tuple.Create(CType(New SelKagiasi, Form), {"2"})})
+            Tuple.Create(CType(New SelKagiasi, Form), {"2"}), Tuple.Create(CType(New SelRenkou, Form), {"10"}),
+            Tuple.Create(CType(New SelKagiasi, Form), {"30"})})
         For Each c In charts
             WriteStock(closes, closes.Select(Function(p) p + 1).ToArray(), closes.Select(Function(p) p - 1).ToArray())
             Try
