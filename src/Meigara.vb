@@ -20,7 +20,7 @@ Public Class Meigara
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim frm As Object = Nothing
+        Dim frm As Form = Nothing
 
         If ListBox1.SelectedIndex < 0 Then Beep() : Exit Sub
         Dim item() As String = ListBox1.SelectedItem.ToString().Split(New Char() {"　"c}, 2)
@@ -53,10 +53,8 @@ Public Class Meigara
             Case 21 : CalShinne() : frm = New DrwShinne
             Case 22 : CalKagiasi() : frm = New drwKagiasi
         End Select
-        ' What a chart draws in its Load, before it is on screen, is lost: it draws once more here.
+        ' What a chart draws in its Load, before it is on screen, is lost; its first Paint draws it.
         frm.Show()
-        Application.DoEvents()
-        frm.MyGraph()
         Me.Close()
     End Sub
 
