@@ -4,14 +4,9 @@ Public Class SelRenkou
         ' A box that is not a positive number leaves nothing to draw: beep and stay open.
         If Val(TextBox1.Text) <= 0 Then Beep() : Exit Sub
         Haba = Val(TextBox1.Text)
-        Nsel = 20
-        Tit0 = "練行足"
-        Tit1 = "（終値）"
+        Meigara.Choose(Me, 20, "練行足", "（終値）")
         ' DrwRenkou builds its own title around TIT.
         TIT = Tit1
-        Dim frm As New Meigara
-        frm.Show()
-        Me.Close()
     End Sub
 
 End Class
