@@ -73,13 +73,7 @@ Public Class ChartWindowTests
         chart.Invalidate()
         chart.Update()
         Application.DoEvents()
-        ' The chart's drawing reaches the screen once its Graphics are finalized.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
-        Threading.Thread.Sleep(200)
-        Dim p = chart.PointToScreen(New Point(CInt(DrwAxe.Ax0) - 1, CInt(DrwAxe.Ay1) + 40))
-        Using bmp As New Bitmap(3, 100), g = Graphics.FromImage(bmp)
-            g.CopyFromScreen(p, Point.Empty, bmp.Size)
+        Using bmp = ScreenPart(chart, New Point(CInt(DrwAxe.Ax0) - 1, CInt(DrwAxe.Ay1) + 40), New Size(3, 100))
             Dim black = 0
             For x = 0 To 2
                 For y = 0 To 99

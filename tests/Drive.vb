@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports TechAnal
 
@@ -113,6 +114,21 @@ Public Module Drive
         GetType(ScrollBar).GetMethod("OnScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(
             bar, {New ScrollEventArgs(ScrollEventType.ThumbTrack, bar.Value, value)})
     End Sub
+
+    ''' <summary>
+    ''' What the screen shows of the given size at the point p of a chart's client area, once the
+    ''' chart's drawing has reached the screen: its Graphics are finalized.
+    ''' </summary>
+    Public Function ScreenPart(ByVal chart As Form, ByVal p As Point, ByVal size As Size) As Bitmap
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Threading.Thread.Sleep(200)
+        Dim bmp As New Bitmap(size.Width, size.Height)
+        Using g = Graphics.FromImage(bmp)
+            g.CopyFromScreen(chart.PointToScreen(p), Point.Empty, size)
+        End Using
+        Return bmp
+    End Function
 
     ''' <summary>The text of a chart's box.</summary>
     Public Function Box(ByVal form As Form, ByVal k As Integer) As String

@@ -33,14 +33,8 @@ Public Class PntFigTests
     ''' </summary>
     Private Shared Function Marked(ByVal chart As DrwPntFig, ByVal m As Integer, ByVal price As Single, ByVal buy As Boolean) As Boolean
         chart.MyGraph()
-        ' The chart's drawing reaches the screen once its Graphics are finalized.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
-        Threading.Thread.Sleep(200)
         DrwGra.Xw = m - 0.1! : DrwGra.Yw = price : chart.WLDSCR()
-        Dim p = chart.PointToScreen(New Point(CInt(DrwGra.Xs) + If(buy, 4, 2), CInt(DrwGra.Ys) + 3))
-        Using bmp As New Bitmap(1, 1), g = Graphics.FromImage(bmp)
-            g.CopyFromScreen(p, Point.Empty, New Size(1, 1))
+        Using bmp = ScreenPart(chart, New Point(CInt(DrwGra.Xs) + If(buy, 4, 2), CInt(DrwGra.Ys) + 3), New Size(1, 1))
             Return bmp.GetPixel(0, 0).ToArgb() = If(buy, Color.Red, Color.Blue).ToArgb()
         End Using
     End Function
