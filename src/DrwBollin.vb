@@ -11,7 +11,7 @@ Imports TechAnal.Tempor
 
 Public Class DrwBollin
 
-    Private Ylen, tmp As Integer
+    Private Ylen As Integer
 
     Private Sub DrwBollin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Left = Screen.PrimaryScreen.Bounds.Left
@@ -121,7 +121,7 @@ Public Class DrwBollin
 
         '[HorizontalScrollbar0]
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
         '[-Start][Kaburoku][Kab_Ndsp][Kab_Ken][Kab_Kst]
@@ -204,16 +204,16 @@ L1:
         Next
     End Sub
     Sub SCALE4()
-        Dim n As Single
+        Dim stp As Single
 
-        n = (Max - Min) / 20
-        ' Power of ten at or below a twentieth of the range. Example: Max 1870, Min 1170 gives n =
-        ' 35 and TIC = 10; n / TIC = 3.5 is rounded to 4, so TIC becomes 20 and Ntv 100. A range
+        stp = (Max - Min) / 20
+        ' Power of ten at or below a twentieth of the range. Example: Max 1870, Min 1170 gives stp =
+        ' 35 and TIC = 10; stp / TIC = 3.5 is rounded to 4, so TIC becomes 20 and Ntv 100. A range
         ' of a few yen gets a step below 1.
-        TIC = 10 ^ Int(Math.Log(n) / Math.Log(10.0))
-        n = CInt(n / TIC)
-        If n >= 5 Then : TIC = 5.0 * TIC
-        ElseIf n >= 2 Then : TIC = 2.0 * TIC
+        TIC = 10 ^ Int(Math.Log(stp) / Math.Log(10.0))
+        stp = CInt(stp / TIC)
+        If stp >= 5 Then : TIC = 5.0 * TIC
+        ElseIf stp >= 2 Then : TIC = 2.0 * TIC
         End If
 
         Ntv = 5 * TIC
@@ -389,13 +389,13 @@ L3:
     ' ---------------------------
     ' - Display In # of Xw(mx)
     Private Sub DISP_KAB()
-        Dim t, m, d As Single
+        Dim yy, mm, dd As Single
         ' Only days inside the visible window are shown.
         If 0 < n And Kst <= n And n <= Ken Then
             ' Builds the text as 20YY/MM/DD with zero padding, so 240315 becomes 2024/03/15.
-            t = Dt(n) \ 10000 : ss = FNNUM(2000 + t)
-            m = (Dt(n) - 10000 * t) \ 100 : ss = ss & "/" & Strings.Right("0" & FNNUM(m), 2)
-            d = Dt(n) - 10000 * t - 100 * m : ss = ss & "/" & Strings.Right("0" & FNNUM(d), 2)
+            yy = Dt(n) \ 10000 : ss = FNNUM(2000 + yy)
+            mm = (Dt(n) - 10000 * yy) \ 100 : ss = ss & "/" & Strings.Right("0" & FNNUM(mm), 2)
+            dd = Dt(n) - 10000 * yy - 100 * mm : ss = ss & "/" & Strings.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = ss
             TextBox2.Text = St(n) : TextBox3.Text = Hi(n)
             TextBox4.Text = Lo(n) : TextBox5.Text = En(n)
@@ -429,7 +429,7 @@ L3:
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwBollin_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
         x = e.X : y = e.Y
         If dx0 <= x And x <= dx1 And dy1 <= y And y <= dy0 Then
@@ -477,7 +477,7 @@ L3:
         End If
 
     End Function
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim frm As Meigara
         frm = New Meigara
         Napp += 1
@@ -494,7 +494,7 @@ L3:
         frm = New mnuTechAnal
         frm.Show()
     End Sub
-    Private Sub Button4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim frm As SelBollin
         frm = New SelBollin
         frm.Show()
