@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Drawing
-Imports ActiveMarket       'いんたぁねっと　2011/10/7
 
 Public Class DrwDirMov
 
@@ -99,7 +98,7 @@ Public Class DrwDirMov
         Label12.Text = Str(Cod) + " " + Mei
 
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
 
@@ -309,8 +308,6 @@ Public Class DrwDirMov
     ''' previous Ys0.
     ''' </summary>
     Public Sub DrawEachGraph()
-
-        Dim g As System.Drawing.Graphics = Me.CreateGraphics
 
         Call GraNam()      'first chart draw (株価)
         Call GraWhole()
@@ -828,7 +825,7 @@ Public Class DrwDirMov
     End Sub
 
   
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwDirMov_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         x = e.X : y = e.Y
 
