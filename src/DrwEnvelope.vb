@@ -2,9 +2,9 @@ Imports System.Windows.Forms
 
 Public Class DrwEnvelope
     Dim Ylen As Integer
-    Dim tmp As Integer
+    Dim Nlin As Integer
 
-    Private Sub DrwEnvelop_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwEnvelope_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Left = Screen.PrimaryScreen.Bounds.Left
         Me.Width = Screen.PrimaryScreen.Bounds.Width
         Me.Top = Screen.PrimaryScreen.Bounds.Top
@@ -132,7 +132,7 @@ Public Class DrwEnvelope
 
         ' スクロール
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
         Ndsp = 150
         ' The chart starts on the latest 150 days: Ken = Nkab and Kst = Nkab - 149.
@@ -171,15 +171,15 @@ Public Class DrwEnvelope
         XaxSec()
 
         GraRosoku()
-        tmp = 1
+        Nlin = 1
         DrwMav5()
-        tmp = 2
+        Nlin = 2
         DrwMav5()
-        tmp = 3
+        Nlin = 3
         DrwMav5()
-        tmp = 4
+        Nlin = 4
         DrwMav5()
-        tmp = 5
+        Nlin = 5
         DrwMav5()
         n = Ken
         DISP_KAB()
@@ -305,9 +305,9 @@ Public Class DrwEnvelope
                 ' straight segment.
                 If ind = 0 Then
                     ind = 1
-                    ' tmp selects the line: 1 is the moving average, 2 and 3 the inner band, 4 and
+                    ' Nlin selects the line: 1 is the moving average, 2 and 3 the inner band, 4 and
                     ' 5 the outer band.
-                    Select Case tmp
+                    Select Case Nlin
                         Case 1
                             t = 1 '移動平均
                         Case 2
@@ -322,7 +322,7 @@ Public Class DrwEnvelope
                     Yw = t * MAV(Xw)
                     Call WLDSCR()
                     Try
-                        Select Case tmp
+                        Select Case Nlin
                             Case 1
                                 myDC.FillRectangle(BrBlu, Xs, Ys, 1, 1)
                             Case 2
@@ -339,7 +339,7 @@ Public Class DrwEnvelope
                         Exit Sub
                     End Try
                 Else
-                    Select Case tmp
+                    Select Case Nlin
                         Case 1
                             Yw = MAV(Xw)
                             Call WLDSCR()
@@ -481,16 +481,16 @@ Public Class DrwEnvelope
     Private Sub DISP_KAB()
         Dim Mtuk As Single
         Dim Mhiz As Single
-        Dim K As Single
+        Dim Mnen As Single
 
         ' 一覧表の表示
         If n > 0 And Kst <= n And n <= Ken Then
-            K = Dt(n) \ 10000
-            ss = FNNUM(2000 + K)
+            Mnen = Dt(n) \ 10000
+            ss = FNNUM(2000 + Mnen)
             ' FNNUM drops the sign space that Str adds, and Right("0" & ..., 2) pads month and day
             ' to two digits, so 8 becomes 08.
-            Mtuk = (Dt(n) - 10000 * K) \ 100 : ss = ss & "/" & Strings.Right("0" & FNNUM(Mtuk), 2)
-            Mhiz = Dt(n) - 10000 * K - 100 * Mtuk : ss = ss & "/" & Strings.Right("0" & FNNUM(Mhiz), 2)
+            Mtuk = (Dt(n) - 10000 * Mnen) \ 100 : ss = ss & "/" & Strings.Right("0" & FNNUM(Mtuk), 2)
+            Mhiz = Dt(n) - 10000 * Mnen - 100 * Mtuk : ss = ss & "/" & Strings.Right("0" & FNNUM(Mhiz), 2)
             TextBox1.Text = ss
             TextBox2.Text = St(n)
             TextBox3.Text = Hi(n)
@@ -530,7 +530,7 @@ Public Class DrwEnvelope
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwEnvelope_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         x = e.X
         y = e.Y
         If (dx0 <= x And x <= dx1 And dy1 <= y And y <= dy0) Then
