@@ -76,7 +76,7 @@ Public Class DrwIchimoku
 
         '*** スクロールバーの位置
         HScrollBar1.Left = PBsize.PB1lft + 110
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PBsize.PB2wid
         HScrollBar1.Top = PBsize.PB1top + 540
 
         Ylen = 450
@@ -211,7 +211,7 @@ Public Class DrwIchimoku
     End Sub
     '***** 描画 *****
     Public Sub DrawEachGraph()
-        Dim myBlu As New Pen(System.Drawing.Color.Tomato)
+        Dim myTom As New Pen(System.Drawing.Color.Tomato)
         Dim myGrn As New Pen(System.Drawing.Color.Green)
         Dim myVio As New Pen(System.Drawing.Color.Violet)
         Dim g As System.Drawing.Graphics
@@ -242,9 +242,9 @@ Public Class DrwIchimoku
         TextBox8.Top = PBsize.PB1top + 23 : TextBox8.Left = PBsize.PB1lft + 348
 
         '-----1 20081009
-        myBlu.DashStyle = Drawing2D.DashStyle.Dash
+        myTom.DashStyle = Drawing2D.DashStyle.Dash
         Tempor.t0 = PBsize.PB1lft + 400 : Tempor.t1 = PBsize.PB1top + 30
-        g.DrawLine(myBlu, Tempor.t0, Tempor.t1, Tempor.t0 + 45, Tempor.t1)
+        g.DrawLine(myTom, Tempor.t0, Tempor.t1, Tempor.t0 + 45, Tempor.t1)
         g.DrawString(Ltr2(3), DrwPen.FntR09, Brushes.Tomato, PBsize.PB1lft + 445, PBsize.PB1top + 25)
         TextBox9.Width = 45 : TextBox9.Height = 10
         TextBox9.Top = PBsize.PB1top + 23 : TextBox9.Left = PBsize.PB1lft + 505
@@ -337,13 +337,13 @@ Public Class DrwIchimoku
         Next DrwGra.Xw
     End Sub
     Public Sub GraRosoku()
-        Dim d As Single
-        Dim myBlu As New Pen(System.Drawing.Color.Tomato)
+        Dim 終値 As Single
+        Dim myTom As New Pen(System.Drawing.Color.Tomato)
         Dim myGrn As New Pen(System.Drawing.Color.Green)
         Dim myVio As New Pen(System.Drawing.Color.Violet)
         Dim g As System.Drawing.Graphics
         g = CreateGraphics()
-        myBlu.DashStyle = Drawing2D.DashStyle.DashDot
+        myTom.DashStyle = Drawing2D.DashStyle.DashDot
         myGrn.DashStyle = Drawing2D.DashStyle.Dash
         myVio.DashStyle = Drawing2D.DashStyle.Dash
         '*** 枠内の罫線を描く
@@ -374,23 +374,23 @@ Public Class DrwIchimoku
             Tempor.t = KabDim.Dt(DrwGra.Xw)
 
             DrwGra.Yw = KabDim.St(DrwGra.Xw) : Call WLDSCR() : Dim 始値 As Single = DrwGra.Ys
-            DrwGra.Yw = KabDim.En(DrwGra.Xw) : Call WLDSCR() : d = DrwGra.Ys
-            DrwGra.Yw = KabDim.Hi(DrwGra.Xw) : Call WLDSCR() : Dim 高安 As Single = DrwGra.Ys
-            DrwGra.Yw = KabDim.Lo(DrwGra.Xw) : Call WLDSCR() : Dim 終値 As Single = DrwGra.Ys
-            ' Higher prices map to smaller screen y. 始値 < d therefore means the open is above the
+            DrwGra.Yw = KabDim.En(DrwGra.Xw) : Call WLDSCR() : 終値 = DrwGra.Ys
+            DrwGra.Yw = KabDim.Hi(DrwGra.Xw) : Call WLDSCR() : Dim 高値 As Single = DrwGra.Ys
+            DrwGra.Yw = KabDim.Lo(DrwGra.Xw) : Call WLDSCR() : Dim 安値 As Single = DrwGra.Ys
+            ' Higher prices map to smaller screen y. 始値 < 終値 therefore means the open is above the
             ' close, drawn as a blue body, while a close above the open is red. An equal open and
             ' close draws a short cross instead of a body.
-            If 始値 < d Then
-                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1.0!, 始値, 3.0!, d - 始値)
-                g.DrawLine(Pens.Blue, DrwGra.Xs, 高安, DrwGra.Xs, 終値)
-            ElseIf (始値 > d) Then
-                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1.0!, d, 3.0!, 始値 - d)
-                g.DrawLine(Pens.Red, DrwGra.Xs, 高安, DrwGra.Xs, 終値)
+            If 始値 < 終値 Then
+                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1.0!, 始値, 3.0!, 終値 - 始値)
+                g.DrawLine(Pens.Blue, DrwGra.Xs, 高値, DrwGra.Xs, 安値)
+            ElseIf (始値 > 終値) Then
+                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1.0!, 終値, 3.0!, 始値 - 終値)
+                g.DrawLine(Pens.Red, DrwGra.Xs, 高値, DrwGra.Xs, 安値)
             Else
                 Try
                     ' An exception here stops drawing all remaining candles.
                     g.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1.0!, 始値, DrwGra.Xs + 1.0!, 始値) '+
-                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs, 高安, DrwGra.Xs, 終値) '|
+                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs, 高値, DrwGra.Xs, 安値) '|
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -472,7 +472,7 @@ Public Class DrwIchimoku
                 Else
                     DrwGra.Yw = Tempor.SP1(DrwGra.Xw)
                     Call WLDSCR()
-                    g.DrawLine(myBlu, Tempor.t0, Tempor.t1, DrwGra.Xs, DrwGra.Ys)
+                    g.DrawLine(myTom, Tempor.t0, Tempor.t1, DrwGra.Xs, DrwGra.Ys)
                     Tempor.t0 = DrwGra.Xs
                     Tempor.t1 = DrwGra.Ys
                 End If
@@ -554,20 +554,20 @@ Public Class DrwIchimoku
     End Sub
 
     Private Sub DISP_KAB()
-        Dim i, MM, DD As Single
+        Dim YY, MM, DD As Single
 
         ' An index outside Kst..Ken, or one that is not positive, leaves the boxes showing their
         ' previous values.
         If (Tempor.n > 0) And (KabDim.Kst <= Tempor.n) And (Tempor.n <= KabDim.Ken) Then
-            ' Dt holds a date as a YYMMDD number shown as 20YY. For example, 81009 gives i = 8, MM
+            ' Dt holds a date as a YYMMDD number shown as 20YY. For example, 81009 gives YY = 8, MM
             ' = 10, DD = 9, which shows as "2008/10/09". Right(…, 2) pads single digits with a
             ' leading zero.
-            i = KabDim.Dt(Tempor.n) \ 10000
+            YY = KabDim.Dt(Tempor.n) \ 10000
 
-            Tempor.ss = FNNUM(2000 + i)
-            MM = (KabDim.Dt(Tempor.n) - 10000 * i) \ 100
+            Tempor.ss = FNNUM(2000 + YY)
+            MM = (KabDim.Dt(Tempor.n) - 10000 * YY) \ 100
             Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(MM), 2)
-            DD = KabDim.Dt(Tempor.n) - 10000 * i - 100 * MM
+            DD = KabDim.Dt(Tempor.n) - 10000 * YY - 100 * MM
             Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(DD), 2)
             TextBox1.Text = Tempor.ss
 
@@ -593,8 +593,8 @@ Public Class DrwIchimoku
     End Sub
 
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
-        Dim s As Graphics = CreateGraphics()
-        s.Clear(System.Drawing.SystemColors.ActiveBorder)
+        Dim g As Graphics = CreateGraphics()
+        g.Clear(System.Drawing.SystemColors.ActiveBorder)
 
         ' Ken follows the scroll value, and Kst keeps the window at Ndsp days. The value boxes
         ' then show the last visible day.
@@ -611,7 +611,7 @@ Public Class DrwIchimoku
 
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwIchimoku_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
         Tempor.x = e.X : Tempor.y = e.Y
 
