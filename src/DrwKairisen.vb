@@ -127,7 +127,7 @@ Public Class DrwKairisen
         Label16.Text = Str(MeiLst.Cod) & " " & MeiLst.Mei
 
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
 
@@ -660,21 +660,21 @@ Public Class DrwKairisen
         Ys = Ys0 + Ytrn * (Yw - Yw0)
     End Sub
     Private Sub DISP_KAB()
-        Dim c As Single
-        Dim b As Single
-        Dim a As Single
+        Dim yy As Single
+        Dim mm As Single
+        Dim dd As Single
 
         ' Ignores any index outside the drawn window.
         If n > 0 And Kst <= n And n <= Ken Then
 
             'データ枠表示
-            c = CLng(Dt(n)) \ 10000
-            ss = FNNUM(2000 + c)
-            b = CLng(Dt(n) - 10000 * c) \ 100
+            yy = Dt(n) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(n) - 10000 * yy) \ 100
             ' Month and day are zero-padded to two digits, e.g. 3 → "03".
-            ss = ss & "/" & Strings.Right("0" & FNNUM(b), 2)
-            a = Dt(n) - 10000 * c - 100 * b
-            ss = ss & "/" & Strings.Right("0" & FNNUM(a), 2)
+            ss = ss & "/" & Strings.Right("0" & FNNUM(mm), 2)
+            dd = Dt(n) - 10000 * yy - 100 * mm
+            ss = ss & "/" & Strings.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = ss
 
             TextBox2.Text = St(n)
@@ -727,7 +727,7 @@ Public Class DrwKairisen
     ''' Handles the form's own MouseMove. Inside the chart band, x picks a day; outside it, the left
     ''' side gives Kst and anything else gives Ken.
     ''' </summary>
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwKairisen_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         'マウスの動き判定
 
         x = e.X
@@ -775,7 +775,7 @@ Public Class DrwKairisen
         End If
     End Sub
     Public Function FNNUM(ByVal T) As Single
-        t0 = CSng(Mid$(Str$(T), 2))
+        t0 = Mid$(Str$(T), 2)
         If Math.Abs(T) < 1 Then
             If T < 0 Then
                 FNNUM = "-0." + t0
