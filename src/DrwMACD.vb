@@ -4,7 +4,7 @@ Imports System.drawing
 Imports System.Windows.Forms
 Public Class DrwMACD
 
-    Dim Ylen As Integer, tmp As Integer
+    Dim Ylen As Integer
 
     Private Sub DrwMACD_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
@@ -88,7 +88,7 @@ Public Class DrwMACD
 
         Label18.Top = PB1top + 520 : Label18.Left = PB1lft + 420 : Label18.Text = "立　会　年　月　日"
 
-        HScrollBar1.Left = PB1lft + 85 : HScrollBar1.Width = 755 : HScrollBar1.Top = PB1top + 540
+        HScrollBar1.Left = PB1lft + 85 : HScrollBar1.Width = PB2wid : HScrollBar1.Top = PB1top + 540
 
         Ylen = 440
         ' Ylen 440 split 3:1 gives Yunt 110: 330 px for prices and 110 px for the MACD panel
@@ -378,17 +378,17 @@ Public Class DrwMACD
     End Sub
     ''' <summary>
     ''' Picks a grid step of 5, 10, 20 or 50 times a power of ten and widens Min and Max outward to
-    ''' multiples of it. Example: Min 1234, Max 1987 gives s 38, TIC 10 then 20, step Ntv 100, range
-    ''' 1200 to 2000.
+    ''' multiples of it. Example: Min 1234, Max 1987 gives stp 38, TIC 10 then 20, step Ntv 100,
+    ''' range 1200 to 2000.
     ''' </summary>
     Sub SCALE4()
-        Dim s As Integer
+        Dim stp As Integer
 
-        s = (Max - Min) / 20
-        ' s is an Integer, so a range under 10 rounds to 0 and gives the smallest step, 5.
-        If s = 0 Then TIC = 1 Else TIC = 10 ^ (Int(Math.Log(s) / Math.Log(10)))
-        s = s / TIC
-        If s >= 5 Then TIC = 5 * TIC Else If s >= 2 Then TIC = 2 * TIC
+        stp = (Max - Min) / 20
+        ' stp is an Integer, so a range under 10 rounds to 0 and gives the smallest step, 5.
+        If stp = 0 Then TIC = 1 Else TIC = 10 ^ (Int(Math.Log(stp) / Math.Log(10)))
+        stp = stp / TIC
+        If stp >= 5 Then TIC = 5 * TIC Else If stp >= 2 Then TIC = 2 * TIC
         ' Fxp counts the decimals the step needs; with the steps built above it stays 0.
         Ntv = 5 * TIC : Fxp = 0
         Do While Math.Abs(Int(Ntv * 10 ^ Fxp + 0.5) - Ntv * 10 ^ Fxp) >= 0.0001
@@ -400,17 +400,17 @@ Public Class DrwMACD
     End Sub
 
     Private Sub DISP_KAB()
-        Dim n2 As Single, n3 As Single, n1 As Single
+        Dim mm As Single, dd As Single, yy As Single
         ' n must be above 0 because the close change reads En(n - 1), and must lie among the shown
         ' days.
         If n > 0 And Kst <= n And n <= Ken Then
-            n1 = Dt(n) \ 10000
-            ss = FNNUM(2000 + n1)
-            n2 = (Dt(n) - 10000 * n1) \ 100
+            yy = Dt(n) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(n) - 10000 * yy) \ 100
             ' Right("0" & ..., 2) pads month and day to two digits.
-            ss = ss + "/" + Strings.Right(("0" & FNNUM(n2)), 2)
-            n3 = Dt(n) - 10000 * n1 - 100 * n2
-            ss = ss + "/" + Strings.Right(("0" & FNNUM(n3)), 2)
+            ss = ss + "/" + Strings.Right(("0" & FNNUM(mm)), 2)
+            dd = Dt(n) - 10000 * yy - 100 * mm
+            ss = ss + "/" + Strings.Right(("0" & FNNUM(dd)), 2)
             TextBox1.Text = ss
 
             TextBox2.Text = St(n)
@@ -460,7 +460,7 @@ Public Class DrwMACD
         n = Ken
         DISP_KAB()
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, _
+    Private Sub DrwMACD_MouseMove(ByVal sender As Object, _
                 ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         x = e.X : y = e.Y
 
@@ -517,7 +517,7 @@ Public Class DrwMACD
         End If
     End Function
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim frm As New Meigara
         ' Napp cycles 1 through Nmei, wrapping back to 1.
         Napp = Napp + 1
@@ -525,7 +525,7 @@ Public Class DrwMACD
         frm.Show()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' End stops the whole application at once.
         Beep()
         End
@@ -536,7 +536,7 @@ Public Class DrwMACD
         frm.Show()
     End Sub
 
-    Private Sub Button4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         Dim frm As New SelMACD
         frm.Show()
     End Sub
