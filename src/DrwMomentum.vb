@@ -6,8 +6,7 @@ Public Class DrwMomentum
     Private PB1lft As Integer, PB1wid As Integer, PB1top As Integer, PB1hgt As Integer
     Private PB2lft As Integer, PB2wid As Integer, PB2top As Integer, PB2hgt As Integer
     Private Ylen As Integer
-    Private tmp As Integer
-    Private Sub DrmMom_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwMomentum_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
         ' The form covers the whole primary screen.
         Me.Left = Windows.Forms.Screen.PrimaryScreen.Bounds.Left
@@ -101,7 +100,7 @@ Public Class DrwMomentum
         Label9.Text = "ム"
         HScrollBar1.Left = PB1lft + 85
         ' Matches PB2wid so the bar spans the plot width.
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
         Ylen = 450
         ' The window shows Ndsp = 150 days ending at Ken, so Kst = Ken - 149. With Nkab = 400 it
@@ -225,7 +224,7 @@ Public Class DrwMomentum
             End If
         Next
     End Sub
-    Overloads Sub GraRosoku()               'ﾛｰｿｸ足（ＰＢ＃２）
+    Sub GraRosoku()                         'ﾛｰｿｸ足（ＰＢ＃２）
         Dim gr As System.Drawing.Graphics = Me.CreateGraphics()
         DrwAxe.Dy = NumGra.Yunt * NumGra.Yrat
         DrwGra.Xw0 = KabDim.Kst - 1
@@ -282,7 +281,7 @@ Public Class DrwMomentum
         Next
         ' Pixels per day for the mouse lookup: 755 / 151 = 5.0, matching the 5-pixel day spacing
         ' of the X axis.
-        Tempor.dlt = CDbl(Tempor.dx1 - Tempor.dx0) / (KabDim.Ndsp + 1)
+        Tempor.dlt = (Tempor.dx1 - Tempor.dx0) / (KabDim.Ndsp + 1)
         DrwGra.Xw = KabDim.Kst - 1
         DrwGra.Yw = DrwAxe.Ymax
         WLDSCR()
@@ -293,7 +292,7 @@ Public Class DrwMomentum
         WLDSCR()
         gr.DrawRectangle(DrwPen.myBlk, Tempor.t0, Tempor.t1, DrwGra.Xs - Tempor.t0, DrwGra.Ys - Tempor.t1)
     End Sub
-    Overloads Sub GraMom()
+    Sub GraMom()
         Dim gr As System.Drawing.Graphics = Me.CreateGraphics()
         Dim myGrDash As New System.Drawing.Pen(System.Drawing.Color.Green)
         myGrDash.DashStyle = Drawing2D.DashStyle.Dash
@@ -303,8 +302,8 @@ Public Class DrwMomentum
         DrwGra.Yw1 = DrwAxe.Zmax
         ' The momentum band is the bottom 150 pixels of the 450-pixel area, below the 300-pixel
         ' price band.
-        DrwGra.Ys0 = DrwAxe.Atop + 450
-        DrwGra.Ys1 = DrwGra.Ys0 - 150
+        DrwGra.Ys0 = DrwAxe.Atop + Ylen
+        DrwGra.Ys1 = DrwGra.Ys0 - NumGra.Yunt
         WSCOEF()
         For DrwGra.Yw = DrwAxe.Zmin To DrwAxe.Zmax Step DrwAxe.Zntv
             DrwGra.Xw = KabDim.Kst - 1
@@ -428,7 +427,7 @@ Public Class DrwMomentum
         Tempor.n = KabDim.Ken
         DISP_KAB()
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwMomentum_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Tempor.x = e.X : Tempor.y = e.Y
         If Tempor.dy1 <= Tempor.y And Tempor.y <= Tempor.dy0 Then
             If Tempor.x > Tempor.dx1 Then
