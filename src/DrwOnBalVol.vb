@@ -2,7 +2,6 @@ Option Explicit On
 
 Public Class DrwOnBalVol
     Private Ylen As Integer
-    Private tmp As Integer
 
     Private Sub DrwOnBalVol_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
@@ -14,9 +13,9 @@ Public Class DrwOnBalVol
 
         Beep()
 
-        PB1lft = CInt((Me.Width - Z5wid) / 2)
+        PB1lft = (Me.Width - Z5wid) / 2
         PB1wid = Z5wid
-        PB1top = CInt((Me.Height - Z5hgt) / 2)
+        PB1top = (Me.Height - Z5hgt) / 2
         PB1hgt = Z5hgt
         Xcnt = Me.Width \ 2
 
@@ -27,13 +26,13 @@ Public Class DrwOnBalVol
         ' Buttons are 180 wide at centre offsets -390, -190, +10 and +210, leaving 20 px between
         ' them.
         Me.Button1.Top = PB1top + PB1hgt - 50
-        Me.Button1.Left = CInt(Xcnt + 210)
+        Me.Button1.Left = Xcnt + 210
         Me.Button2.Top = PB1top + PB1hgt - 50
-        Me.Button2.Left = CInt(Xcnt - 390)
+        Me.Button2.Left = Xcnt - 390
         Me.Button3.Top = PB1top + PB1hgt - 50
-        Me.Button3.Left = CInt(Xcnt - 190)
+        Me.Button3.Left = Xcnt - 190
         Me.Button4.Top = PB1top + PB1hgt - 50
-        Me.Button4.Left = CInt(Xcnt + 10)
+        Me.Button4.Left = Xcnt + 10
 
         PB2wid = 755
         PB2lft = PB1lft + (PB1wid - PB2wid) \ 2 + 55
@@ -84,7 +83,7 @@ Public Class DrwOnBalVol
         Me.Label16.Text = "Ｖ"
 
         ' Width 755 matches PB2wid so the bar spans the plot width.
-        HScrollBar1.Left = PB1lft + 85 : HScrollBar1.Width = 755
+        HScrollBar1.Left = PB1lft + 85 : HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
         Ylen = 450
@@ -93,11 +92,11 @@ Public Class DrwOnBalVol
         ' The user can scroll only up to Maximum - LargeChange + 1, so the +9 makes Nkab the last
         ' reachable day. For example, Nkab = 500 gives Maximum 509 and a top value of 500. Minimum
         ' Ndsp keeps Kst = Ken - Ndsp + 1 at 1 or more.
-        Me.HScrollBar1.Maximum = CInt(Nkab + 9)
-        Me.HScrollBar1.Minimum = CInt(Ndsp)
+        Me.HScrollBar1.Maximum = Nkab + 9
+        Me.HScrollBar1.Minimum = Ndsp
         Me.HScrollBar1.LargeChange = 10
         Me.HScrollBar1.SmallChange = 1
-        Me.HScrollBar1.Value = CInt(Nkab)
+        Me.HScrollBar1.Value = Nkab
         MyGraph()
     End Sub
 
@@ -107,7 +106,7 @@ Public Class DrwOnBalVol
         ' OBV the bottom 150.
         Yrat = 2 : Zrat = 1
         Trat = Yrat + Zrat
-        Yunt = CInt((Ylen) / (Trat))
+        Yunt = Ylen / Trat
 
         ' Min, Max, Ntv and Fxp are shared by both scale passes, so each result must be copied out
         ' before the next pass overwrites it.
@@ -164,8 +163,8 @@ L1:
 
         Dx = 5 : Dy = Ys0 - Ys1
 
-        dx0 = CInt(Xs0) : dx1 = CInt(Xs1)
-        dy1 = CInt(Atop) : dy0 = CInt(Ahgt)
+        dx0 = Xs0 : dx1 = Xs1
+        dy1 = Atop : dy0 = Ahgt
 
         Yr0 = -1 : Mo0 = 0
 
@@ -184,18 +183,18 @@ L1:
             Yw = Ay1 : Call WLDSCR()
 
             g.DrawLine(myWht, Xs, Ys, t0, t1)
-            g.DrawString(CStr(Mo0), FntR09, BrBlk, Xs - 8, t1 + 5)
+            g.DrawString(Mo0, FntR09, BrBlk, Xs - 8, t1 + 5)
 
             If Yr0 = Yr Then GoTo L1
 
             Yr0 = Yr
-            g.DrawString(CStr(2000 + Yr0), FntR09, BrBlk, Xs - 8, t1 + 20)
+            g.DrawString(2000 + Yr0, FntR09, BrBlk, Xs - 8, t1 + 20)
 L1:
         Next
 
     End Sub
     Public Sub GraRosoku()
-        Dim En0, En1, Hi1, Lo1 As Single
+        Dim St1, En1, Hi1, Lo1 As Single
 
         Dim g As System.Drawing.Graphics = Me.CreateGraphics
 
@@ -212,27 +211,27 @@ L1:
             Xw = Xw1 : Call WLDSCR() : g.DrawLine(myWht, Xs, Ys, t0, t1)
             u = Str(Yw).Length : t = Int(Str(Yw).Length)
 
-            g.DrawString(CStr(Yw), FntR09, BrBlk, t0 - t * 7, t1 - 10)
+            g.DrawString(Yw, FntR09, BrBlk, t0 - t * 7, t1 - 10)
         Next
 
         For Xw = Kst To Ken
             t = Dt(Xw)
-            Yw = St(Xw) : Call WLDSCR() : En0 = Ys
+            Yw = St(Xw) : Call WLDSCR() : St1 = Ys
             Yw = En(Xw) : Call WLDSCR() : En1 = Ys
             Yw = Hi(Xw) : Call WLDSCR() : Hi1 = Ys
             Yw = Lo(Xw) : Call WLDSCR() : Lo1 = Ys
 
-            ' Screen Y grows downward, so En0 < En1 means the close is below the open. Falling
+            ' Screen Y grows downward, so St1 < En1 means the close is below the open. Falling
             ' days are blue, rising days red, and unchanged days a short cross.
-            If En0 < En1 Then
-                g.FillRectangle(BrBlu, Xs - 1, En0, 3, En1 - En0)
+            If St1 < En1 Then
+                g.FillRectangle(BrBlu, Xs - 1, St1, 3, En1 - St1)
                 g.DrawLine(Pens.Blue, Xs, Hi1, Xs, Lo1)
-            ElseIf En0 > En1 Then
-                g.FillRectangle(BrRed, Xs - 1, En1, 3, En0 - En1)
+            ElseIf St1 > En1 Then
+                g.FillRectangle(BrRed, Xs - 1, En1, 3, St1 - En1)
                 g.DrawLine(myRed, Xs, Hi1, Xs, Lo1)
             Else
                 Try
-                    g.DrawLine(Pens.DarkCyan, Xs - 1, En0, Xs + 1, En0)
+                    g.DrawLine(Pens.DarkCyan, Xs - 1, St1, Xs + 1, St1)
                     g.DrawLine(Pens.DarkCyan, Xs, Hi1, Xs, Lo1)
                 Catch ex As Exception
                     Exit For
@@ -244,7 +243,7 @@ L1:
 
 
         ' Pixel width of one day over the Ndsp + 1 world span; 755 px over 151 slots gives 5.
-        dlt = CSng((dx1 - dx0) / (Ndsp + 1))
+        dlt = (dx1 - dx0) / (Ndsp + 1)
 
         Xw = Kst - 1 : Yw = Ymax
         Call WLDSCR() : t0 = Xs : t1 = Ys
@@ -263,7 +262,7 @@ L1:
 
         Xw0 = Kst - 1 : Xw1 = Ken + 1
         Yw0 = Zmin : Yw1 = Zmax
-        Ys0 = Atop + 450 : Ys1 = Ys0 - 150
+        Ys0 = Atop + Ylen : Ys1 = Ys0 - Yunt
         Call WSCOEF()
 
         For Yw = Zmin To Zmax Step Zntv
@@ -328,8 +327,8 @@ L1:
         ' Picks a grid step of 1, 2 or 5 times a power of ten from a twentieth of the range, then
         ' widens Min and Max to multiples of it. Example: 812..1530 gives tch 35.9, TIC 10 then 20,
         ' Ntv 100 and a range of 800..1600.
-        tch = CSng((Max - Min) / 20)
-        TIC = CSng(10 ^ Int(Math.Log(tch) / Math.Log(10)))
+        tch = (Max - Min) / 20
+        TIC = 10 ^ Int(Math.Log(tch) / Math.Log(10))
         tch = CInt(tch / TIC)
         If tch >= 5 Then
             TIC = 5 * TIC
@@ -343,7 +342,7 @@ L1:
             Fxp = Fxp + 1
         Loop
         Min = Ntv * Int(Min / Ntv)
-        Max = CSng(Ntv * Int(Max / Ntv + 0.9999))
+        Max = Ntv * Int(Max / Ntv + 0.9999)
 
     End Sub
     Private Sub DISP_KAB()
@@ -355,33 +354,33 @@ L1:
         Dim yy, mm, dd As Single
 
         yy = Dt(n) \ 10000
-        ss = CStr(FNNUM(2000 + yy))
+        ss = FNNUM(2000 + yy)
         mm = (Dt(n) - 10000 * yy) \ 100
         ss = ss + "/" + Strings.Right("0" & FNNUM(mm), 2)
         dd = Dt(n) - 10000 * yy - 100 * mm
         ss = ss + "/" + Strings.Right("0" & FNNUM(dd), 2)
 
         Me.TextBox1.Text = ss
-        Me.TextBox2.Text = CStr(St(n))
-        Me.TextBox3.Text = CStr(Hi(n))
-        Me.TextBox4.Text = CStr(Lo(n))
-        Me.TextBox5.Text = CStr(En(n))
-        Me.TextBox6.Text = CStr(Dk(n))
-        Me.TextBox7.Text = CStr(En(n) - En(n - 1))
+        Me.TextBox2.Text = St(n)
+        Me.TextBox3.Text = Hi(n)
+        Me.TextBox4.Text = Lo(n)
+        Me.TextBox5.Text = En(n)
+        Me.TextBox6.Text = Dk(n)
+        Me.TextBox7.Text = En(n) - En(n - 1)
         Me.TextBox8.Text = Format(OBV(n), "########")
 
     End Sub
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
-        Dim s As System.Drawing.Graphics = Me.CreateGraphics
+        Dim g As System.Drawing.Graphics = Me.CreateGraphics
 
-        s.Clear(SystemColors.ActiveBorder)
+        g.Clear(SystemColors.ActiveBorder)
         Ken = e.NewValue : Kst = Ken - Ndsp + 1
 
         Call MyGraph()
         n = Ken
         Call DISP_KAB()
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwOnBalVol_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         x = e.X : y = e.Y
 
@@ -394,7 +393,7 @@ L1:
 
             ' Day Kst sits one dlt right of dx0, so x = dx0 + 52 with dlt 5 gives Kst + 9. Points
             ' within the first dlt give Kst - 1, which DISP_KAB ignores.
-            n = CInt(Kst + Int((x - dx0) / dlt) - 1)
+            n = Kst + Int((x - dx0) / dlt) - 1
 
 
         Else
@@ -416,15 +415,12 @@ L99:
         ' "2.5", then "2.50", then "-2.50".
         s = Mid(Str(Int(Math.Abs(n) * (10 ^ Fxp) + 0.5) / (10 ^ Fxp)), 2)
 
-        Dim k = Fxp > 0 And n <> 0
-
         ' Str omits the leading zero, as in " .5".
-        If k And Math.Abs(n) < 1 Then s = "0" + s
+        If Fxp > 0 And n <> 0 And Math.Abs(n) < 1 Then s = "0" + s
         If Fxp > 0 Then
             If InStr(s, ".") = 0 Then s = s + "." 'Add decimal point if none
             t = InStr(s, ".")  ' Purposely reuse t and i again.
-            tmp = CInt(Len(s) - t + 1)      ' No. decimal places after decimal point
-            For i = tmp To Fxp
+            For i = Len(s) - t + 1 To Fxp      ' No. decimal places after decimal point
                 s = s + "0"
             Next
         End If
@@ -435,22 +431,21 @@ L99:
     End Sub
     Public Function FNNUM(ByVal T) As Single
 
-        t0 = CSng(Mid(Str(T), 2))
+        t0 = Mid(Str(T), 2)
 
         If Math.Abs(T) < 1 Then
             If T < 0 Then
-                FNNUM = CSng("-0." + t0)
+                FNNUM = "-0." + t0
             Else
-                FNNUM = CSng("0." + t0)
+                FNNUM = "0." + t0
             End If
         Else
             If T < 0 Then
-                FNNUM = CSng("-" + t0)
+                FNNUM = "-" + t0
             Else
                 FNNUM = t0
             End If
         End If
-        Exit Function
 
     End Function
 
@@ -458,7 +453,7 @@ L99:
         Dim newWin As Meigara
         newWin = New Meigara()
 
-        MeiLst.Napp = CShort(MeiLst.Napp + 1)
+        MeiLst.Napp = MeiLst.Napp + 1
         ' Advances to the next stock, wrapping from Nmei back to 1.
         If MeiLst.Napp > MeiLst.Nmei Then MeiLst.Napp = 1
         newWin.Show()
