@@ -1,9 +1,8 @@
 Public Class DrwParabo
 
     Private Ylen As Integer
-    Private tmp As Integer
 
-    Private Sub DrwPrabo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwParabo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
 
         Me.Left = Screen.PrimaryScreen.Bounds.Left
@@ -107,7 +106,7 @@ Public Class DrwParabo
         Label12.Text = Str(Cod) + " " + Mei
 
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
         Ndsp = 150
@@ -463,15 +462,15 @@ Public Class DrwParabo
 
     Private Sub DISP_KAB()
 
-        Dim Nnn, Mth, Dap As Single
+        Dim yy, mm, dd As Single
         If n > 0 And Kst <= n And n <= Ken Then
             ' The same YYMMDD split, shown as yyyy/mm/dd with a zero-padded month and day.
-            Nnn = Dt(n) \ 10000
-            ss = FNNUM(2000 + Nnn)
-            Mth = (Dt(n) - 10000 * Nnn) \ 100
-            ss = ss + "/" + Microsoft.VisualBasic.Right("0" & FNNUM(Mth), 2)
-            Dap = Dt(n) - 10000 * Nnn - 100 * Mth
-            ss = ss + "/" + Microsoft.VisualBasic.Right("0" & FNNUM(Dap), 2)
+            yy = Dt(n) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(n) - 10000 * yy) \ 100
+            ss = ss + "/" + Microsoft.VisualBasic.Right("0" & FNNUM(mm), 2)
+            dd = Dt(n) - 10000 * yy - 100 * mm
+            ss = ss + "/" + Microsoft.VisualBasic.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = ss
             TextBox2.Text = St(n)
             TextBox3.Text = Hi(n)
@@ -505,7 +504,7 @@ Public Class DrwParabo
     ''' <summary>
     ''' Handles the form's own MouseMove, because the chart is drawn on the form.
     ''' </summary>
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwParabo_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         x = e.X
         y = e.Y
