@@ -1,6 +1,6 @@
 Public Class DrwPcROscil
-    Dim Ylen As Integer, tmp As Integer
-    Private Sub DrwPCR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Dim Ylen As Integer
+    Private Sub DrwPcROscil_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()							'beep when the form is loaded
 
         Left = Screen.PrimaryScreen.Bounds.Left
@@ -83,7 +83,7 @@ Public Class DrwPcROscil
         Label16.Text = "Oscil"
         ''
         HScrollBar1.Left = PB1lft + 85	'Locate HScrollBar1 under Pictue1 (Left)
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
 
         HScrollBar1.Top = PB1top + 540		'Locate HScrollBar1 under Pictue1 (Top)
         ''
@@ -206,9 +206,9 @@ Public Class DrwPcROscil
 
         DrwAxe.Dx = 5
         DrwAxe.Dy = Ys0 - Ys1		'distance between top and bottom of Price
-        Tempor.dx0 = CInt(Xs0)
-        Tempor.dx1 = CInt(Xs1)
-        Tempor.dy1 = CInt(Atop)
+        Tempor.dx0 = Xs0
+        Tempor.dx1 = Xs1
+        Tempor.dy1 = Atop
         Tempor.dy0 = Ahgt
 
         ' yr0 = -1 and mo0 = 0 never match a real date, so the first bar always gets a month line
@@ -342,8 +342,8 @@ Public Class DrwPcROscil
         Xw1 = Ken + 1
         Yw0 = zmin
         Yw1 = zmax
-        Ys0 = Atop + 450			'bottom position of Volume
-        Ys1 = Ys0 - 150				'top position of Volume
+        Ys0 = Atop + Ylen			'bottom position of Volume
+        Ys1 = Ys0 - Yunt				'top position of Volume
         WSCOEF()					'set Xtrn & Ytrn
         For Yw = zmin To zmax Step zntv
             Xw = Kst - 1			  	'  Near by Xw0
@@ -507,7 +507,7 @@ Public Class DrwPcROscil
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwPcROscil_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Tempor.x = e.X			'e.x>>X  e.y>>Y
         Tempor.y = e.Y
         ''
@@ -565,17 +565,17 @@ Public Class DrwPcROscil
 
     '*** GetDec of CSng(Mid(Str(param), 2))
     Function FNNUM(ByVal T) As Single
-        Tempor.t0 = CSng(Mid(Str(T), 2))
+        Tempor.t0 = Mid(Str(T), 2)
 
         If Math.Abs(T) < 1 Then
             If T < 0 Then
-                Return CSng("-0." + Tempor.t0)
+                Return "-0." + Tempor.t0
             Else
-                Return CSng("0." + Tempor.t0)
+                Return "0." + Tempor.t0
             End If
         Else
             If T < 0 Then
-                Return CSng("-" + Tempor.t0)
+                Return "-" + Tempor.t0
             Else
                 Return Tempor.t0
             End If
@@ -583,13 +583,13 @@ Public Class DrwPcROscil
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Mei0 As New Meigara
+        Dim frm As New Meigara
 
         Napp = Napp + 1	'display Meigara next young brand
         ' Napp wraps from Nmei back to 1.
         If Napp > Nmei Then Napp = 1
 
-        Mei0.Show()
+        frm.Show()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -599,15 +599,15 @@ Public Class DrwPcROscil
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim mnuTachAna0 As New mnuTechAnal
+        Dim frm As New mnuTechAnal
 
-        mnuTachAna0.Show()
+        frm.Show()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim selPcROscil0 As New SelPcROscil()
+        Dim frm As New SelPcROscil()
 
-        selPcROscil0.Show()
+        frm.Show()
     End Sub
 
     Private Sub Label11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label11.Click
