@@ -224,11 +224,11 @@ Public Class DrwPntFig
     End Sub
 
     Public Sub XaxSec()
-        Dim MyPen As Graphics
+        Dim g As Graphics
         ' Drawing through CreateGraphics is not kept. Any repaint of the form erases the chart,
         ' and MyGraph, which handles Paint, draws it again.
-        MyPen = Me.CreateGraphics()
-        MyPen.Clear(System.Drawing.SystemColors.ActiveBorder)
+        g = Me.CreateGraphics()
+        g.Clear(System.Drawing.SystemColors.ActiveBorder)
         Xs0 = Ax0
         Xs1 = Ax0 + Ax1
         ' The world X range runs one column past each end, so the first and last columns sit one
@@ -252,20 +252,20 @@ Public Class DrwPntFig
             Xw = i : Yw = Ymin : WLDSCR() : t0 = Xs : t1 = Ys : Yw = Ymax : WLDSCR()
             ' Every tenth column gets a solid line and a number; the others get dashed lines.
             If 10 * (i \ 10) = i Then
-                MyPen.DrawLine(myWht, Xs, Ys, t0, t1)
+                g.DrawLine(myWht, Xs, Ys, t0, t1)
                 ' Str puts a leading space before non-negative numbers, so t is the digit count
                 ' plus one. It is used to roughly centre the label.
                 t = Int(Len(Str(i + 1)))
-                MyPen.DrawString(CStr(i), FntR09, BrBlk, t0 - 3 * t, t1 + 5)
+                g.DrawString(i, FntR09, BrBlk, t0 - 3 * t, t1 + 5)
             Else
                 myYel.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
-                MyPen.DrawLine(myYel, Xs, Ys, t0, t1)
+                g.DrawLine(myYel, Xs, Ys, t0, t1)
             End If
         Next
     End Sub
     Public Sub YaxSec()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xs0 = Ax0
         Xs1 = Ax0 + Ax1
         ' Grid lines run from Xw0 to Xw1, so they span the whole frame whatever Xw0 is.
@@ -279,20 +279,20 @@ Public Class DrwPntFig
         ' After SCALE4, Ymin and Ymax are multiples of Yntv, so the loop ends exactly on Ymax.
         For u = Ymin To Ymax Step Yntv
             Xw = Xw0 : Yw = u : WLDSCR() : t0 = Xs : t1 = Ys : Xw = Xw1 : WLDSCR()
-            MyPen.DrawLine(myWht, t0, t1, Xs, Ys)
+            g.DrawLine(myWht, t0, t1, Xs, Ys)
             t = Int(Len(Str(Yw)))
-            MyPen.DrawString(CStr(Yw), FntR09, BrBlk, t0 - t * 7, t1 - 8)
+            g.DrawString(Yw, FntR09, BrBlk, t0 - t * 7, t1 - 8)
         Next
-        MyPen.DrawRectangle(myBlk, Ax0, Ay1, Ax1, Ay0)
+        g.DrawRectangle(myBlk, Ax0, Ay1, Ax1, Ay0)
         ' The axis title is written as two characters stacked vertically.
-        MyPen.DrawString("株", FntB09, BrBlk, PB1lft + 30, Ay1 + 1 * (Ylen / 3))
-        MyPen.DrawString("価", FntB09, BrBlk, PB1lft + 30, Ay1 + 2 * (Ylen / 3) + 20)
-        MyPen.DrawString("柱　　番　　号", FntB09, BrBlk, Ax0 + Ax1 / 2.5, Ys0 + 25)
+        g.DrawString("株", FntB09, BrBlk, PB1lft + 30, Ay1 + 1 * (Ylen / 3))
+        g.DrawString("価", FntB09, BrBlk, PB1lft + 30, Ay1 + 2 * (Ylen / 3) + 20)
+        g.DrawString("柱　　番　　号", FntB09, BrBlk, Ax0 + Ax1 / 2.5, Ys0 + 25)
     End Sub
 
     Private Sub DrwPnt()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xs0 = Ax0
         Xs1 = Ax0 + Ax1
         Xw0 = Rst - 1
@@ -320,7 +320,6 @@ Public Class DrwPntFig
                 dy1 = dy0 - Haba
             End If
             ii = nn
-            ii = ii
             For i = Tno(m0) To nn
                 If jnd(i) = 0 Then
                     Ageru()
@@ -337,15 +336,15 @@ Public Class DrwPntFig
     ''' box up.
     ''' </summary>
     Public Sub Ageru()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xw = m0 - 0.1
         Yw = dy0 : WLDSCR() : x1 = Xs - 1 : y1 = Ys
         Xw = m0 + 0.1 : Yw = dy1 : WLDSCR() : x2 = Xs : y2 = Ys
-        MyPen.DrawLine(myRed, x1, y1, x2, y2)
+        g.DrawLine(myRed, x1, y1, x2, y2)
         Xw = m0 - 0.1 : Yw = dy1 : WLDSCR() : x1 = Xs - 1 : y1 = Ys
         Xw = m0 + 0.1 : Yw = dy0 : WLDSCR() : x2 = Xs + 1 : y2 = Ys
-        MyPen.DrawLine(myRed, x1, y1, x2, y2)
+        g.DrawLine(myRed, x1, y1, x2, y2)
         dy0 = dy0 + Haba : dy1 = dy0 + Haba
     End Sub
 
@@ -353,10 +352,10 @@ Public Class DrwPntFig
     ''' Draws a 6-pixel circle centred on the box, then moves one box down.
     ''' </summary>
     Public Sub Sageru()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xw = m0 : Yw = (dy0 + dy1) / 2 : WLDSCR() : x = Xs - 3 : y = Ys - 3
-        MyPen.DrawEllipse(myBlu, x, y, 6, 6)
+        g.DrawEllipse(myBlu, x, y, 6, 6)
         dy0 = dy1 : dy1 = dy0 - Haba
     End Sub
 
@@ -364,10 +363,10 @@ Public Class DrwPntFig
     ''' Filled circle whose top-left corner sits at dy0. It also moves dy0 and dy1 one box down.
     ''' </summary>
     Public Sub MrkUri()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xw = m0 - 0.1 : Yw = dy0 : WLDSCR() : x1 = Xs - 1 : y1 = Ys
-        MyPen.FillEllipse(BrBlu, x1, y1, 6, 6)
+        g.FillEllipse(BrBlu, x1, y1, 6, 6)
         dy0 = dy1 : dy1 = dy0 - Haba
     End Sub
     ''' <summary>
@@ -375,10 +374,10 @@ Public Class DrwPntFig
     ''' branches.
     ''' </summary>
     Private Sub MrkKai()
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
+        Dim g As Graphics
+        g = Me.CreateGraphics()
         Xw = m0 - 0.1 : Yw = dy0 : WLDSCR() : x = Xs - 1 : y = Ys
-        MyPen.FillRectangle(BrRed, x, y, 7, 6)
+        g.FillRectangle(BrRed, x, y, 7, 6)
     End Sub
 
     ''' <summary>
@@ -389,7 +388,6 @@ Public Class DrwPntFig
         Xtrn = (Xs1 - Xs0) / (Xw1 - Xw0)
         If Yw1 = Yw0 Then Stop
         Ytrn = (Ys1 - Ys0) / (Yw1 - Yw0)
-        Exit Sub
     End Sub
 
     ''' <summary>
@@ -399,14 +397,12 @@ Public Class DrwPntFig
         ' 世界座標→小画面座標(絶対位置)の変換
         Xs = Xs0 + Xtrn * (Xw - Xw0)
         Ys = Ys0 + Ytrn * (Yw - Yw0)
-        Exit Sub
-
     End Sub
 
-    Private Sub HScrollBar1_Scroll_1(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
-        MyPen.Clear(System.Drawing.SystemColors.ActiveBorder)
+    Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
+        Dim g As Graphics
+        g = Me.CreateGraphics()
+        g.Clear(System.Drawing.SystemColors.ActiveBorder)
         Ren = e.NewValue
         ' Rounds the scroll position up to a multiple of 10: 57 and 60 both give 60, and 0 gives
         ' 10.
@@ -424,7 +420,7 @@ Public Class DrwPntFig
         MyGraph()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwPntFig_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         ' ポイント当てピクチャボックス 
         x = e.X : y = e.Y
         If x >= dx0 And x <= dx1 Then
@@ -449,23 +445,23 @@ Public Class DrwPntFig
     End Sub
 
     Private Sub DISP_KAB()
-        Dim t0, t1, a As Single
+        Dim yy, mm, dd As Single
         ' n個目の移入データのタイトルテキスト・ボックスへの表示 
         If n > 0 And Rst <= n And n <= Ren Then
             i = jnd(n)
             j = Dno(n)
             ' dt holds dates as YYMMDD with a two-digit year of 2000 or later. For example, 50315
             ' gives 2005/03/15 and 240102 gives 2024/01/02.
-            t0 = (dt(Dno(n))) \ 10000 ' t0 = 年
-            If t0 < 100 Then
-                ss = FNNUM(2000 + t0)
+            yy = (dt(Dno(n))) \ 10000 ' yy = 年
+            If yy < 100 Then
+                ss = FNNUM(2000 + yy)
             Else
-                ss = FNNUM(1900 + t0)
+                ss = FNNUM(1900 + yy)
             End If
-            t1 = ((dt(Dno(n))) - 10000 * t0) \ 100 ' t1 = 月
+            mm = ((dt(Dno(n))) - 10000 * yy) \ 100 ' mm = 月
             ' Month and day are zero-padded to two digits.
-            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(t1), 2)
-            a = dt(Dno(n)) - 10000 * t0 - 100 * t1
+            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(mm), 2)
+            dd = dt(Dno(n)) - 10000 * yy - 100 * mm
             ' Columns past the last real one show dashes.
             If n > Ngyo Then
                 TextBox1.Text = " ----------"
@@ -479,7 +475,7 @@ Public Class DrwPntFig
                 TextBox9.Text = " ------"
                 TextBox10.Text = " ------"
             Else
-                ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(a), 2)
+                ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(dd), 2)
                 TextBox1.Text = ss
                 TextBox2.Text = st(Dno(n))
                 TextBox3.Text = hi(Dno(n))
@@ -497,7 +493,7 @@ Public Class DrwPntFig
     Public Function FNNUM(ByVal T) As Single
         ' Str writes a space or a minus sign before the number, so Mid from 2 keeps only the
         ' magnitude: -3 gives 3, and 0.5 gives ".5". The sign is then added back.
-        t0 = CSng(Mid(Str(T), 2))
+        t0 = Mid(Str(T), 2)
         If Math.Abs(T) < 1 Then
             If T < 0 Then
                 Return "-0." + t0
@@ -964,18 +960,18 @@ Public Class DrwPntFig
         Next
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim MyPen As Graphics
-        MyPen = Me.CreateGraphics()
-        MyPen.Clear(System.Drawing.SystemColors.ActiveBorder)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim g As Graphics
+        g = Me.CreateGraphics()
+        g.Clear(System.Drawing.SystemColors.ActiveBorder)
         ' Moves to the next stock, wrapping from Nmei back to 1, before opening the stock screen.
         Napp = Napp + 1
         If Napp > Nmei Then Napp = 1
-        Dim frm03 As New Meigara
-        frm03.Show()
+        Dim frm As New Meigara
+        frm.Show()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' End stops the program at once; no form closing events run.
         Beep()
         End
@@ -983,17 +979,17 @@ Public Class DrwPntFig
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         ' Each click opens a new instance and leaves this form open.
-        Dim frm05 As New mnuTechAnal
-        frm05.Show()
+        Dim frm As New mnuTechAnal
+        frm.Show()
     End Sub
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim frm08 As New SelPntFig
-        frm08.Show()
+        Dim frm As New SelPntFig
+        frm.Show()
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim frm09 As New TestType
-        frm09.Show()
+        Dim frm As New TestType
+        frm.Show()
     End Sub
 
 End Class
