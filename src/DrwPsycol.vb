@@ -1,8 +1,8 @@
 Imports System.Drawing.Drawing2D
 Public Class DrwPsycol
-    Dim Ylen, tmp As Integer
+    Dim Ylen As Integer
 
-    Private Sub DrwPsyc_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwPsycol_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
 
         Me.Left = Screen.PrimaryScreen.Bounds.Left
@@ -113,7 +113,7 @@ Public Class DrwPsycol
         Label16.Text = "コ"
 
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
 
@@ -141,7 +141,7 @@ Public Class DrwPsycol
         Yrat = 4
         Zrat = 1
         Trat = Yrat + Zrat
-        Yunt = CInt(Ylen / Trat)
+        Yunt = Ylen / Trat
 
         '面の描画
         MNXKAB()
@@ -226,7 +226,7 @@ Public Class DrwPsycol
     End Sub
 
     Public Sub GraRosoku()
-        Dim Ytimo, Yc, Yo, Yh, Yl As Single
+        Dim Yo, Yc, Yh, Yl As Single
         Dim ex As Exception
         Dim myGrD As System.Drawing.Graphics = Me.CreateGraphics()
 
@@ -256,7 +256,7 @@ Public Class DrwPsycol
             t = Dt(Xw)
 
             Yw = St(Xw) : Call WLDSCR()
-            Ytimo = Ys
+            Yo = Ys
 
             Yw = En(Xw) : Call WLDSCR()
             Yc = Ys
@@ -267,17 +267,17 @@ Public Class DrwPsycol
             Yw = Lo(Xw) : Call WLDSCR()
             Yl = Ys
 
-            ' Because of the inverted Y axis, Ytimo < Yc means the close is above the open. Rising
-            ' days are blue, falling days red, and unchanged days get a dark cyan cross.
-            If Ytimo < Yc Then
-                myGrD.FillRectangle(Brushes.Blue, Xs - 1, Ytimo, 3, (Yc - Ytimo))
+            ' Because of the inverted Y axis, Yo < Yc means the close is below the open. Falling
+            ' days are blue, rising days red, and unchanged days get a dark cyan cross.
+            If Yo < Yc Then
+                myGrD.FillRectangle(Brushes.Blue, Xs - 1, Yo, 3, (Yc - Yo))
                 myGrD.DrawLine(Pens.Blue, Xs, Yl, Xs, Yh)
-            ElseIf Ytimo > Yc Then
-                myGrD.FillRectangle(Brushes.Red, Xs - 1, Yc, 3, (Ytimo - Yc))
+            ElseIf Yo > Yc Then
+                myGrD.FillRectangle(Brushes.Red, Xs - 1, Yc, 3, (Yo - Yc))
                 myGrD.DrawLine(Pens.Red, Xs, Yl, Xs, Yh)
             Else
                 Try
-                    myGrD.DrawLine(Pens.DarkCyan, Xs - 1, Ytimo, Xs + 1, Ytimo)
+                    myGrD.DrawLine(Pens.DarkCyan, Xs - 1, Yo, Xs + 1, Yo)
                     myGrD.DrawLine(Pens.DarkCyan, Xs, Yl, Xs, Yh)
                 Catch ex
                     Exit For
@@ -303,12 +303,12 @@ Public Class DrwPsycol
         Dim mypen As Pen
         Dim myGrD As System.Drawing.Graphics = Me.CreateGraphics()
         mypen = New Pen(Color.Green)
-        mypen.DashStyle = mypen.DashStyle.Dash
+        mypen.DashStyle = DashStyle.Dash
 
 
         Xw0 = Kst - 1 : Xw1 = Ken + 1
         Yw0 = Zmin : Yw1 = Zmax
-        Ys0 = Atop + 450 : Ys1 = Ys0 - 90
+        Ys0 = Atop + Ylen : Ys1 = Ys0 - Yunt
 
         Call WSCOEF()
 
@@ -437,7 +437,7 @@ Public Class DrwPsycol
 
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwPsycol_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         x = e.X : y = e.Y
 
         If dy1 <= y And y <= dy0 Then
@@ -448,7 +448,7 @@ Public Class DrwPsycol
             Else
                 ' Maps the cursor x to a day index within the visible window. Outside the chart
                 ' band it snaps to the first or last day.
-                n = CInt(Kst + Int((x - dx0) / dlt) - 1)
+                n = Kst + Int((x - dx0) / dlt) - 1
             End If
         Else
             If x < dx0 Then
