@@ -1,8 +1,7 @@
 Imports System.Drawing.Drawing2D
 Public Class DrwRateChange
     Dim Ylen As Integer
-    Dim tmp As Integer
-    Private Sub DrwROC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwRateChange_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
 
         Me.Left = Screen.PrimaryScreen.Bounds.Left
@@ -121,7 +120,7 @@ Public Class DrwRateChange
         Label16.Left = PB1lft + 30
         Label16.Text = "Ｃ"
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
         Ylen = 450
 
@@ -217,15 +216,14 @@ Public Class DrwRateChange
         Call WSCOEF()
         Dx = 5           '縦線のXメモリ（バー数単位)
         Dy = Ys0 - Ys1   '縦線の高さ
-        dx0 = CInt(Xs0) : dx1 = CInt(Xs1)
-        dy1 = CInt(Atop) : dy0 = Ahgt
+        dx0 = Xs0 : dx1 = Xs1
+        dy1 = Atop : dy0 = Ahgt
         ' Yr0 = -1 and Mo0 = 0 make the first bar always get a month line and a year label.
         Yr0 = -1 : Mo0 = 0
-        Dim sti As Single = Kst : Dim edb As Single = Ken
-        For Xw = sti To edb
+        For Xw = Kst To Ken
             ' Dt holds YYMMDD: 240315 gives Yr 24 and Mo 3, shown as year 2024.
-            Yr = CInt(Int(Dt(Xw) / 10000))
-            Mo = CInt(Int((Dt(Xw) - 10000 * Yr) / 100))
+            Yr = Int(Dt(Xw) / 10000)
+            Mo = Int((Dt(Xw) - 10000 * Yr) / 100)
             If Mo0 <> Mo Then
                 Mo0 = Mo
                 Yw = Ay0 : Call WLDSCR()
@@ -250,8 +248,7 @@ Public Class DrwRateChange
         Ys0 = Atop + Dy : Ys1 = Atop
         Call WSCOEF()                 'ｙ軸係数
         ' The grid starts one step above Ymin; the frame drawn at the end covers the Ymin edge.
-        Dim iy0 As Single = Ymin + Yntv : Dim iy1 As Single = Ymax : Dim iyu As Single = Yntv
-        For Yw = iy0 To iy1 Step iyu  'Ｙ座標メモリ
+        For Yw = Ymin + Yntv To Ymax Step Yntv  'Ｙ座標メモリ
             Xw = Xw0 : Call WLDSCR()  'Ｙ軸に目盛り線
             t0 = Xs : t1 = Ys  
             Xw = Xw1 : Call WLDSCR()  
@@ -260,8 +257,7 @@ Public Class DrwRateChange
             t = Int(Str(Yw).Length)
             g.DrawString(Yw, FntR09, BrBlk, t0 - t * 7, t1 - 10)
         Next Yw
-        Dim sti As Single = Kst : Dim edb As Single = Ken
-        For Xw = sti To edb
+        For Xw = Kst To Ken
             t = Dt(Xw)
             Yw = St(Xw) : Call WLDSCR() : s0 = Ys       ' Ｙ値の座標　始値 
             Yw = En(Xw) : Call WLDSCR() : s1 = Ys       ' Ｙ値の座標　終値 
@@ -298,11 +294,10 @@ Public Class DrwRateChange
         Xw0 = Kst - 1 : Xw1 = Ken + 1
         Yw0 = Zmin : Yw1 = Zmax
         ' The ROC panel runs from Atop + 300 to Atop + 450.
-        Ys0 = Atop + 450 : Ys1 = Ys0 - 150
+        Ys0 = Atop + Ylen : Ys1 = Ys0 - Yunt
         Call WSCOEF()
-        Dim iy0 As Single = Zmin : Dim iy1 As Single = Zmax : Dim iyu As Single = Zntv
 
-        For Yw = iy0 To iy1 Step iyu
+        For Yw = Zmin To Zmax Step Zntv
             Xw = Kst - 1 : Call WLDSCR() : t0 = Xs : t1 = Ys
             Xw = Ken + 1 : Call WLDSCR()
             If Yw = 0 Then
@@ -392,17 +387,17 @@ Public Class DrwRateChange
     Private Sub DISP_KAB()  'キーイン窓の表示
         'キーボードで書き換えができるので最初に制約条件を設ける
         If 0 < n And Kst <= n And n <= Ken Then
-            Dim dday As Single
-            Dim p As Single
-            Dim r As Single
-            ' Dt 240315 splits into r 24, p 3 and dday 15 and shows as 2024/03/15. Right("0" &
+            Dim dd As Single
+            Dim mm As Single
+            Dim yy As Single
+            ' Dt 240315 splits into yy 24, mm 3 and dd 15 and shows as 2024/03/15. Right("0" &
             ' ..., 2) pads each part to two digits.
-            r = Dt(n) \ 10000
-            ss = FNNUM(2000 + r)
-            p = (Dt(n) - 10000 * r) \ 100
-            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(p), 2)
-            dday = Dt(n) - 10000 * r - 100 * p
-            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(dday), 2)
+            yy = Dt(n) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(n) - 10000 * yy) \ 100
+            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(mm), 2)
+            dd = Dt(n) - 10000 * yy - 100 * mm
+            ss = ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = ss
             TextBox2.Text = St(n)
             TextBox3.Text = Hi(n)
@@ -425,7 +420,7 @@ Public Class DrwRateChange
         Call DISP_KAB()
     End Sub
  
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwRateChange_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         x = e.X
         y = e.Y
         If dy1 <= y And y <= dy0 Then
@@ -453,8 +448,7 @@ Public Class DrwRateChange
         ' This rounds |n| to Fxp decimals, and Mid drops the leading blank of Str. For n = -0.25
         ' and Fxp 1, 3 / 10 gives ".3", then "0.3", then "-0.3".
         s = Mid(Str(Int(Math.Abs(n) * (10 ^ Fxp) + 0.5) / (10 ^ Fxp)), 2)
-        Dim flg = (Fxp > 0) And (n <> 0)
-        If flg And Math.Abs(n) < 1 Then
+        If (Fxp > 0) And (n <> 0) And Math.Abs(n) < 1 Then
             s = "0" + s
         End If
         If Fxp > 0 Then
@@ -471,16 +465,16 @@ Public Class DrwRateChange
     End Sub
     Function FNNUM(ByVal T) As Single
         ' For whole numbers, as DISP_KAB passes, this returns T unchanged: Str(3) is " 3".
-        t0 = CSng(Mid(Str(T), 2))
+        t0 = Mid(Str(T), 2)
         If Math.Abs(T) < 1 Then
             If T < 0 Then
-                Return CSng("-0." + t0)
+                Return "-0." + t0
             Else
-                Return CSng("0." + t0)
+                Return "0." + t0
             End If
         Else
             If T < 0 Then
-                Return CSng("-" + t0)
+                Return "-" + t0
             Else
                 Return t0
             End If
