@@ -6,7 +6,6 @@ Imports System.Drawing.Drawing2D
 Public Class DrwRelStrInd
 
     Private Ylen As Integer
-    Private tmp As Integer
 
     Private Sub DrwRelStrInd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Beep()
@@ -141,7 +140,7 @@ Public Class DrwRelStrInd
         Label16.Text = "Ｉ"
 
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
         Ylen = 450
@@ -179,7 +178,7 @@ Public Class DrwRelStrInd
         Ymin = Min : Ymax = Max
         Yntv = Ntv : Yfxp = Fxp
 
-        MnxPCR()
+        MnxRSI()
         Call SCALE4()
         Zmin = Min : Zmax = Max
         Zntv = Ntv : Zfxp = Fxp
@@ -201,7 +200,7 @@ Public Class DrwRelStrInd
         Next i
     End Sub
 
-    Private Sub MnxPCR()
+    Private Sub MnxRSI()
         Min = 1.0E+9 : Max = -Min
         For i = Kst To Ken
             ' -9999 marks days without an RSI value, which are left out of the range.
@@ -242,10 +241,10 @@ Public Class DrwRelStrInd
                 Mo0 = Mo : Yw = Ay0 : Call WLDSCR() : t0 = Xs : t1 = Ys
                 Yw = Ay1 : Call WLDSCR()
                 g0.DrawLine(myWht, Xs, Ys, t0, t1)
-                g0.DrawString(CStr(Mo0), FntR09, BrBlk, Xs - 8, t1 + 5)
+                g0.DrawString(Mo0, FntR09, BrBlk, Xs - 8, t1 + 5)
                 If Yr0 <> Yr Then
                     Yr0 = Yr
-                    g0.DrawString(CStr(2000 + Yr0), FntR09, BrBlk, Xs - 8, t1 + 20)
+                    g0.DrawString(2000 + Yr0, FntR09, BrBlk, Xs - 8, t1 + 20)
                 End If
             End If
         Next Xw
@@ -311,7 +310,7 @@ lblD999:
         Xw0 = Kst - 1 : Xw1 = Ken + 1
         Yw0 = Zmin : Yw1 = Zmax
         ' The RSI pane starts at Atop + 300, where the price pane (Dy = 300) ends.
-        Ys0 = Atop + 450 : Ys1 = Ys0 - 150
+        Ys0 = Atop + Ylen : Ys1 = Ys0 - Yunt
         Call WSCOEF()
 
         For Yw = Zmin To Zmax Step Zntv
@@ -422,7 +421,7 @@ lblD999:
         n = Ken
         Call DISP_KAB()
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwRelStrInd_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         x = e.X : y = e.Y
         If dy1 <= y And y <= dy0 Then
             If x > dx1 Then
@@ -465,13 +464,13 @@ lblD999:
     End Function
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim F110 As New Meigara
+        Dim frm As New Meigara
         ' Napp cycles through 1..Nmei and wraps back to 1.
         Napp = Napp + 1
         If Napp > Nmei Then
             Napp = 1
         End If
-        F110.Show()
+        frm.Show()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -481,15 +480,15 @@ lblD999:
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim mnu As mnuTechAnal
-        mnu = New mnuTechAnal()
-        mnu.Show()
+        Dim frm As mnuTechAnal
+        frm = New mnuTechAnal()
+        frm.Show()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim SelOsciCh As SelRelStrInd
-        SelOsciCh = New SelRelStrInd()
-        SelOsciCh.Show()
+        Dim frm As SelRelStrInd
+        frm = New SelRelStrInd()
+        frm.Show()
     End Sub
 
     Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label2.Click
