@@ -269,17 +269,17 @@ Public Class DrwRenkou
         Xw0 = Kst
         Xw1 = Ken + 1
         ' Screen Y grows downward, so Ymin maps to the bottom edge and Ymax to the top.
-        Ys0 = CSng(Ay0 + Ay1)
+        Ys0 = Ay0 + Ay1
         Ys1 = Ay1
         Yw0 = Ymin
         Yw1 = Ymax
 
         WSCOEF()
 
-        dx0 = CInt(Xs0)
-        dx1 = CInt(Xs1)
-        dy1 = CInt(Ay1)
-        dy0 = CInt(Ay0 + Ay1)
+        dx0 = Xs0
+        dx1 = Xs1
+        dy1 = Ay1
+        dy0 = Ay0 + Ay1
 
         ' Pixel width of one brick slot, since the X range spans ndsp + 1 units; 732 / 101 is
         ' about 7.25 px.
@@ -300,7 +300,7 @@ Public Class DrwRenkou
 
             ' Shifts the label left about 3 px per character to centre it under its grid line.
             t = Int(Len(Str(i + 1)))
-            g.DrawString(CStr(i), FntR09, BrBlk, CSng(t0 - 3 * t), CSng(t1 + 5))
+            g.DrawString(i, FntR09, BrBlk, t0 - 3 * t, t1 + 5)
 
             If i < Ken Then
                 myYel.DashStyle = Drawing.Drawing2D.DashStyle.Dash
@@ -332,7 +332,7 @@ Public Class DrwRenkou
         Xs1 = Alft + Awid
         Xw0 = Alft
         Xw1 = Alft + Awid
-        Ys0 = CSng(Ay0 + Ay1)
+        Ys0 = Ay0 + Ay1
         Ys1 = Ay1
         Yw0 = Ymin
         Yw1 = Ymax
@@ -353,7 +353,7 @@ Public Class DrwRenkou
             g.DrawLine(myWht, Xs, Ys, t0, t1)
 
             t = Int(Len(Str(Yw)))
-            g.DrawString(CStr(Yw), FntR09, BrBlk, CSng(t0 - t * 7), CSng(t1 - 8))
+            g.DrawString(Yw, FntR09, BrBlk, t0 - t * 7, t1 - 8)
 
         Next u
 
@@ -375,7 +375,7 @@ Public Class DrwRenkou
         Xs1 = Ax0 + Ax1
         Xw0 = Rst - 1
         Xw1 = Ren + 1
-        Ys0 = CSng(Ay0 + Ay1)
+        Ys0 = Ay0 + Ay1
         Ys1 = Ay1
         Yw0 = Ymin
         Yw1 = Ymax
@@ -440,8 +440,8 @@ Public Class DrwRenkou
         ' every fifth step. A range of 900 gives m = 45 and TIC = 10, then m = 4 after rounding,
         ' so TIC = 20 and Ntv = 100. The range must be above 0 so m is positive for the
         ' logarithm.
-        Dim m As Single = CSng((Max - Min) / 20)
-        TIC = CSng(10 ^ Int(Math.Log(m) / Math.Log(10)))
+        Dim m As Single = (Max - Min) / 20
+        TIC = 10 ^ Int(Math.Log(m) / Math.Log(10))
 
         m = CInt(m / TIC)
 
@@ -465,7 +465,7 @@ Public Class DrwRenkou
         Min = Ntv * Int(Min / Ntv)
         ' Adding 0.9999 rounds Max up to a whole step; with Ntv = 100, a Max of 1234 becomes 1300
         ' and a Min of 1012 floors to 1000.
-        Max = CSng(Ntv * Int(Max / Ntv + 0.9999))
+        Max = Ntv * Int(Max / Ntv + 0.9999)
         m = CInt((Max - Min) / Haba)
 
     End Sub
@@ -506,7 +506,7 @@ Public Class DrwRenkou
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwRenkou_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
 
         x = e.X
         y = e.Y
@@ -535,16 +535,16 @@ Public Class DrwRenkou
 
     Function FNNUM(ByVal T) As Single
 
-        t0 = CSng(Mid(Str(T), 2))
+        t0 = Mid(Str(T), 2)
         If Math.Abs(T) < 1 Then
             If T < 0 Then
-                FNNUM = CSng("-0." + t0)
+                FNNUM = "-0." + t0
             Else
-                FNNUM = CSng("0." + t0)
+                FNNUM = "0." + t0
             End If
         Else
             If T < 0 Then
-                FNNUM = CSng("-" + t0)
+                FNNUM = "-" + t0
             Else
                 FNNUM = t0
             End If
@@ -556,7 +556,7 @@ Public Class DrwRenkou
 
     Private Sub DISP_KAB()
 
-        Dim t0 As Single, t1 As Single, t2 As Single
+        Dim dd As Single, mm As Single, yy As Single
 
         If n > 0 And Rst <= n And n <= Ren Then
 
@@ -566,14 +566,14 @@ Public Class DrwRenkou
             t = Dt(Tno(n))
             ' Dt holds the date as a YYMMDD number; the year is taken as 2000 plus its first two
             ' digits.
-            t2 = CLng(Dt(Tno(n))) \ 10000
+            yy = Dt(Tno(n)) \ 10000
 
-            ss = CStr(FNNUM(2000 + t2))
-            t1 = CLng((Dt(Tno(n))) - 10000 * t2) \ 100
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(Tno(n)) - 10000 * yy) \ 100
             ' Prefixing "0" and keeping the last two characters pads month and day to two digits.
-            ss = ss + "/" + Strings.Right(CStr("0" & FNNUM(t1)), 2)
-            t0 = Dt(Tno(n)) - (10000 * t2) - (100 * t1)
-            ss = ss + "/" + Strings.Right(CStr("0" & FNNUM(t0)), 2)
+            ss = ss + "/" + Strings.Right("0" & FNNUM(mm), 2)
+            dd = Dt(Tno(n)) - (10000 * yy) - (100 * mm)
+            ss = ss + "/" + Strings.Right("0" & FNNUM(dd), 2)
 
             ' n lies in the padding between Nren and the rounded-up Ren, where no brick exists, so
             ' only the total is shown.
@@ -584,21 +584,21 @@ Public Class DrwRenkou
                 TextBox4.Text = " ------"
                 TextBox5.Text = " ------"
                 TextBox6.Text = " ------"
-                TextBox7.Text = CStr(Nren)
+                TextBox7.Text = Nren
                 TextBox8.Text = " ------"
                 TextBox9.Text = " ------"
                 TextBox10.Text = " ------"
             Else
                 TextBox1.Text = ss
-                TextBox2.Text = CStr(st(Tno(n)))
-                TextBox3.Text = CStr(Hi(Tno(n)))
-                TextBox4.Text = CStr(Lo(Tno(n)))
-                TextBox5.Text = CStr(En(Tno(n)))
-                TextBox6.Text = CStr(Dk(Tno(n)))
-                TextBox7.Text = CStr(Nren)
-                TextBox8.Text = CStr(n)
-                TextBox9.Text = CStr(Low(n))
-                TextBox10.Text = CStr(Upp(n))
+                TextBox2.Text = st(Tno(n))
+                TextBox3.Text = Hi(Tno(n))
+                TextBox4.Text = Lo(Tno(n))
+                TextBox5.Text = En(Tno(n))
+                TextBox6.Text = Dk(Tno(n))
+                TextBox7.Text = Nren
+                TextBox8.Text = n
+                TextBox9.Text = Low(n)
+                TextBox10.Text = Upp(n)
             End If
 
         End If
@@ -613,8 +613,8 @@ Public Class DrwRenkou
 
         If MeiLst.Napp > MeiLst.Nmei Then MeiLst.Napp = 1
 
-        Dim obj As New Meigara
-        obj.Show()
+        Dim frm As New Meigara
+        frm.Show()
 
 
     End Sub
@@ -628,15 +628,15 @@ Public Class DrwRenkou
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-        Dim obj As New mnuTechAnal
-        obj.Show()
+        Dim frm As New mnuTechAnal
+        frm.Show()
 
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
-        Dim obj As New SelRenkou
-        obj.Show()
+        Dim frm As New SelRenkou
+        frm.Show()
 
     End Sub
 
