@@ -1,6 +1,5 @@
 Public Class DrwRnkCorInd
     Dim Ylen As Int32
-    Dim tmp As Int32
 
     Private Sub DrwRnkCorInd_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles MyBase.Load
@@ -111,7 +110,7 @@ Public Class DrwRnkCorInd
 
         HScrollBar1.Left = PB1lft + 85
         ' The width matches PB2wid (755), the plot width.
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
 
@@ -280,7 +279,7 @@ Public Class DrwRnkCorInd
     ''' </summary>
     Public Sub GraRosoku()    'Draw First Graph
 
-        Dim y0, y1, y2, y3 As Single
+        Dim yStart, yEnd, yHigh, yLow As Single
         Dim myps As System.Drawing.Graphics
         myps = Me.CreateGraphics() '結果コントロールのグラフィックス・オブジェクトの作成
 
@@ -324,32 +323,32 @@ Public Class DrwRnkCorInd
             DrwGra.Yw = KabDim.St(DrwGra.Xw)
 
             Call WLDSCR()
-            y2 = DrwGra.Ys
+            yStart = DrwGra.Ys
 
             DrwGra.Yw = KabDim.En(DrwGra.Xw)
 
             Call WLDSCR()
-            y1 = DrwGra.Ys
+            yEnd = DrwGra.Ys
 
             DrwGra.Yw = KabDim.Hi(DrwGra.Xw)
 
             Call WLDSCR()
-            y0 = DrwGra.Ys
+            yHigh = DrwGra.Ys
 
             DrwGra.Yw = KabDim.Lo(DrwGra.Xw)
 
             Call WLDSCR()
-            y3 = DrwGra.Ys
+            yLow = DrwGra.Ys
 
-            ' Screen y grows downward, so y2 < y1 means the open is above the close. A falling day
-            ' is drawn blue and a rising day red. A day whose open equals its close gets neither
+            ' Screen y grows downward, so yStart < yEnd means the open is above the close. A falling
+            ' day is drawn blue and a rising day red. A day whose open equals its close gets neither
             ' body nor wick.
-            If y2 < y1 Then
-                myps.FillRectangle(DrwPen.BrBlu, DrwGra.Xs - 1, y2, 3, y1 - y2)
-                myps.DrawLine(DrwPen.myBlu, DrwGra.Xs, y0, DrwGra.Xs, y3)
-            ElseIf y2 > y1 Then
-                myps.FillRectangle(DrwPen.BrRed, DrwGra.Xs - 1, y1, 3, y2 - y1)
-                myps.DrawLine(DrwPen.myRed, DrwGra.Xs, y0, DrwGra.Xs, y3)
+            If yStart < yEnd Then
+                myps.FillRectangle(DrwPen.BrBlu, DrwGra.Xs - 1, yStart, 3, yEnd - yStart)
+                myps.DrawLine(DrwPen.myBlu, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
+            ElseIf yStart > yEnd Then
+                myps.FillRectangle(DrwPen.BrRed, DrwGra.Xs - 1, yEnd, 3, yStart - yEnd)
+                myps.DrawLine(DrwPen.myRed, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
             End If
         Next DrwGra.Xw
 
@@ -375,10 +374,10 @@ Public Class DrwRnkCorInd
     ''' </summary>
     Public Sub GraRCI() 'Draw Second and Third Grapf
         Dim myps As System.Drawing.Graphics
-        Dim BoldPen As New Pen(Color.Green)
+        Dim DashPen As New Pen(Color.Green)
         myps = Me.CreateGraphics() '結果コントロールのグラフィックス・オブジェクトの作成
 
-        BoldPen.DashStyle = Drawing2D.DashStyle.Dash
+        DashPen.DashStyle = Drawing2D.DashStyle.Dash
 
         DrwAxe.Dz = NumGra.Yunt * NumGra.Zrat
         DrwGra.Xw0 = KabDim.Kst - 1           'Left
@@ -401,7 +400,7 @@ Public Class DrwRnkCorInd
             Call WLDSCR()
             ' Zmin is a multiple of Zntv, so the loop lands on 0 whenever 0 is in range.
             If DrwGra.Yw = 0.0 Then
-                myps.DrawLine(BoldPen, DrwGra.Xs, DrwGra.Ys, t0, t1)
+                myps.DrawLine(DashPen, DrwGra.Xs, DrwGra.Ys, t0, t1)
             Else
                 myps.DrawLine(DrwPen.myWht, DrwGra.Xs, DrwGra.Ys, t0, t1)
             End If
@@ -594,7 +593,7 @@ Public Class DrwRnkCorInd
         Call DISP_KAB()
 
     End Sub
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, _
+    Private Sub DrwRnkCorInd_MouseMove(ByVal sender As Object, _
    ByVal e As System.Windows.Forms.MouseEventArgs) _
    Handles MyBase.MouseMove
 
@@ -645,7 +644,7 @@ Public Class DrwRnkCorInd
     Public Function FNNUM(ByVal T) As Single
 
         ' Mid(Str(T), 2) drops the sign position, so t0 holds the magnitude.
-        t0 = CSng(Mid(Str(T), 2))
+        t0 = Mid(Str(T), 2)
         If Math.Abs(T) < 1 Then
             If T < 0 Then
                 FNNUM = "-0." + t0
