@@ -7,7 +7,7 @@ Public Class DrwShinne
     Private Ylen, Yunt As Integer
     Private Tdsp As Integer
 
-    Private Sub DrawShin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwShinne_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Left = Screen.PrimaryScreen.Bounds.Left
         Width = Screen.PrimaryScreen.Bounds.Width
         Top = Screen.PrimaryScreen.Bounds.Top
@@ -166,13 +166,10 @@ Public Class DrwShinne
         DrwSin()
     End Sub
     Public Sub MNXSIN()    ' find Min / Max in each Section
-        Dim d0, d1 As Integer
         ' On an empty range (Kst > Ken) these start values are left unchanged.
         Min = 1000000000.0!
         Max = -Min
-        d0 = Kst
-        d1 = Ken
-        For i = d0 To d1 Step 1
+        For i = Kst To Ken Step 1
             If Min > Low(i) Then Min = Low(i)
             If Max < Upp(i) Then Max = Upp(i)
         Next i
@@ -214,7 +211,6 @@ Public Class DrwShinne
         Ay0 = PB2hgt
     End Sub
     Public Sub XaxSec()   ' x axis section
-        Dim d0, d1 As Integer
         Dim G As Graphics = Me.CreateGraphics
         Xs0 = Ax0
         Xs1 = Ax0 + Ax1
@@ -236,10 +232,8 @@ Public Class DrwShinne
         dy0 = Ay0 + Ay1
         ' This is the pixel width per world column. Ax1 700 over 101 columns gives about 6.93.
         dlt = Ax1 / (Ndsp + 1)
-        d0 = Rst - 1
-        d1 = Ren + 1
 
-        For i = d0 To d1
+        For i = Rst - 1 To Ren + 1
             Xw = i
             Yw = Ymin
             WLDSCR()
@@ -250,7 +244,7 @@ Public Class DrwShinne
             If 10 * (i \ 10) = i Then
                 G.DrawLine(myWht, Xs, Ys, t0, t1)
                 t = Int(Str(i + 1).Length)
-                G.DrawString(CStr(i), FntR09, BrBlk, t0 - 3 * t, t1 + 5)
+                G.DrawString(i, FntR09, BrBlk, t0 - 3 * t, t1 + 5)
             Else
                 myYel.DashStyle = Drawing2D.DashStyle.Dash
                 G.DrawLine(myYel, Xs, Ys, t0, t1)
@@ -282,7 +276,7 @@ Public Class DrwShinne
             WLDSCR()
             G.DrawLine(myWht, t0, t1, Xs, Ys)
             t = Int(Str(Yw).Length)
-            G.DrawString(CStr(Yw), FntR09, BrBlk, t0 - t * 7, t1 - 8)
+            G.DrawString(Yw, FntR09, BrBlk, t0 - t * 7, t1 - 8)
         Next u
         G.DrawRectangle(myBlk, Ax0, Ay1, Ax1, Ay0)   ' 2番目の描画　外枠
 
@@ -337,7 +331,7 @@ Public Class DrwShinne
         Ys = Ys0 + Ytrn * (Yw - Yw0)
     End Sub
 
-    Private Sub HScrollBar1_Scroll_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
+    Private Sub HScrollBar1_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
         Dim G As Graphics = Me.CreateGraphics
 
         ' Drawing goes straight to the form through CreateGraphics, so the old page has to be
@@ -363,7 +357,7 @@ Public Class DrwShinne
 
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwShinne_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         x = e.X
         y = e.Y
         If x >= dx0 And x <= dx1 And y >= dy1 And y <= dy0 Then
@@ -407,31 +401,31 @@ Public Class DrwShinne
     End Function
     Private Sub DISP_KAB()
         If n > 0 And Rst <= n And n <= Ren Then
-            Dim m, d, h As Single
+            Dim yy, mm, dd As Single
             i = jnd(n)
             j = Tno(n)
             t = Dt(Tno(n))
-            ' Dt is split into its leading, middle and trailing two-digit pairs, shown as 2000 + m
-            ' / d / h with zero padding.
-            m = Dt(Tno(n)) \ 10000
-            ss = FNNUM(2000 + m)
-            d = (Dt(Tno(n)) - 10000 * m) \ 100
-            ss = ss + "/" + VB.Right("0" & FNNUM(d), 2)
-            h = Dt(Tno(n)) - 10000 * m - 100 * d
-            ss = ss + "/" + VB.Right("0" & FNNUM(h), 2)
+            ' Dt is split into its leading, middle and trailing two-digit pairs, shown as 2000 + yy
+            ' / mm / dd with zero padding.
+            yy = Dt(Tno(n)) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(Tno(n)) - 10000 * yy) \ 100
+            ss = ss + "/" + VB.Right("0" & FNNUM(mm), 2)
+            dd = Dt(Tno(n)) - 10000 * yy - 100 * mm
+            ss = ss + "/" + VB.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = ss
-            TextBox2.Text = CStr(St(Tno(n)))
-            TextBox3.Text = CStr(Hi(Tno(n)))
-            TextBox4.Text = CStr(Lo(Tno(n)))
-            TextBox5.Text = CStr(En(Tno(n)))
-            TextBox6.Text = CStr(Dk(Tno(n)))
-            TextBox7.Text = CStr(n)
-            TextBox8.Text = CStr(Low(n))
-            TextBox9.Text = CStr(Upp(n))
+            TextBox2.Text = St(Tno(n))
+            TextBox3.Text = Hi(Tno(n))
+            TextBox4.Text = Lo(Tno(n))
+            TextBox5.Text = En(Tno(n))
+            TextBox6.Text = Dk(Tno(n))
+            TextBox7.Text = n
+            TextBox8.Text = Low(n)
+            TextBox9.Text = Upp(n)
         End If
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' 銘柄変更
         Beep()
         Napp = Napp + 1
@@ -441,13 +435,13 @@ Public Class DrwShinne
         NewForm.Show()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' The End that follows stops the whole application at once.
         Beep()
         End
     End Sub
 
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim NewForm As New mnuTechAnal
         NewForm.Show()
     End Sub
