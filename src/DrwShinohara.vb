@@ -131,7 +131,7 @@ Public Class DrwShinohara
         Label15.Text = Str(MeiLst.Cod) & " " & MeiLst.Mei
 
         HScrollBar1.Left = PBsize.PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PBsize.PB2wid
         HScrollBar1.Top = PBsize.PB1top + 540
         ' Ylen 440 split 3:1:1 gives Trat 5 and Yunt 440 \ 5 = 88, so the price panel is 264 px
         ' and each ratio panel 88 px.
@@ -252,9 +252,6 @@ Public Class DrwShinohara
     ''' from the Ys0 the previous panel left, so price, then AR/BR, then the others stack downward.
     ''' </summary>
     Public Sub DrawEachGraph()
-        Dim myGrph As Graphics = Me.CreateGraphics()
-        Dim myPenG As New Pen(Color.Green)
-        myPenG.DashStyle = Drawing2D.DashStyle.Dash
         GraNam() : GraWhole() : XaxSec() : GraRosoku() : GraABR() : GraOTH()
     End Sub
     Public Sub GraNam()
@@ -303,9 +300,7 @@ Public Class DrwShinohara
     End Sub
     Public Sub GraRosoku()
         Dim myGrph As Graphics = Me.CreateGraphics()
-        Dim myPenG As New Pen(Color.Green)
-        Dim HI As Single, LO As Single, x0 As Single, y0 As Single
-        myPenG.DashStyle = Drawing2D.DashStyle.Dash
+        Dim yStart As Single, yEnd As Single, yHigh As Single, yLow As Single
         ' The price panel takes Yrat of the Trat units below Atop, 3 × 88 = 264 px, and leaves Ys0
         ' at its bottom for GraABR.
         DrwGra.Xw0 = KabDim.Kst - 1 : DrwGra.Xw1 = KabDim.Ken + 1 : DrwGra.Yw0 = DrwAxe.Ymin : DrwGra.Yw1 = DrwAxe.Ymax : DrwGra.Ys1 = DrwAxe.Atop : DrwGra.Ys0 = DrwGra.Ys1 + NumGra.Yunt * NumGra.Yrat : WSCOEF()
@@ -317,20 +312,18 @@ Public Class DrwShinohara
             myGrph.DrawString(DrwGra.Yw, DrwPen.FntR09, DrwPen.BrBlk, Tempor.t0 - Tempor.t * 7, Tempor.t1 - 10)
         Next DrwGra.Yw
         For DrwGra.Xw = KabDim.Kst To KabDim.Ken
-            Tempor.t = KabDim.Dt(DrwGra.Xw) : DrwGra.Yw = KabDim.St(DrwGra.Xw) : WLDSCR() : HI = DrwGra.Ys : DrwGra.Yw = KabDim.En(DrwGra.Xw) : Call WLDSCR() : LO = DrwGra.Ys
-            DrwGra.Yw = KabDim.Hi(DrwGra.Xw) : Call WLDSCR() : x0 = DrwGra.Ys : DrwGra.Yw = KabDim.Lo(DrwGra.Xw) : Call WLDSCR() : y0 = DrwGra.Ys
-            ' HI and LO are the screen y of open and close, and screen y grows downward. HI < LO
-            ' means a close below the open and draws blue, HI > LO draws red, and equal draws a
-            ' short dark cyan dash. x0 and y0 hold the screen y of the high and the low for the
-            ' wick.
-            If HI < LO Then
-                myGrph.FillRectangle(Brushes.Blue, DrwGra.Xs - 1, HI, 3, LO - HI) : myGrph.DrawLine(Pens.Blue, DrwGra.Xs, x0, DrwGra.Xs, y0)
-            ElseIf HI > LO Then
-                myGrph.FillRectangle(Brushes.Red, DrwGra.Xs - 1, LO, 3, HI - LO) : myGrph.DrawLine(Pens.Red, DrwGra.Xs, x0, DrwGra.Xs, y0)
+            Tempor.t = KabDim.Dt(DrwGra.Xw) : DrwGra.Yw = KabDim.St(DrwGra.Xw) : WLDSCR() : yStart = DrwGra.Ys : DrwGra.Yw = KabDim.En(DrwGra.Xw) : Call WLDSCR() : yEnd = DrwGra.Ys
+            DrwGra.Yw = KabDim.Hi(DrwGra.Xw) : Call WLDSCR() : yHigh = DrwGra.Ys : DrwGra.Yw = KabDim.Lo(DrwGra.Xw) : Call WLDSCR() : yLow = DrwGra.Ys
+            ' Screen y grows downward, so yStart < yEnd means a close below the open and draws blue,
+            ' yStart > yEnd draws red, and equal draws a short dark cyan dash.
+            If yStart < yEnd Then
+                myGrph.FillRectangle(Brushes.Blue, DrwGra.Xs - 1, yStart, 3, yEnd - yStart) : myGrph.DrawLine(Pens.Blue, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
+            ElseIf yStart > yEnd Then
+                myGrph.FillRectangle(Brushes.Red, DrwGra.Xs - 1, yEnd, 3, yStart - yEnd) : myGrph.DrawLine(Pens.Red, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
             Else
                 ' An exception here ends the candle loop for the rest of the window.
                 Try
-                    myGrph.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1, HI, DrwGra.Xs + 1, HI) : myGrph.DrawLine(Pens.DarkCyan, DrwGra.Xs, x0, DrwGra.Xs, y0)
+                    myGrph.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1, yStart, DrwGra.Xs + 1, yStart) : myGrph.DrawLine(Pens.DarkCyan, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
                 Catch ex As Exception : Exit For
                 End Try
             End If
@@ -453,12 +446,12 @@ Public Class DrwShinohara
     ''' their previous text.
     ''' </summary>
     Private Sub DISP_KAB()
-        Dim Dy As Single, Mo As Single, Yr As Single
+        Dim dd As Single, mm As Single, yy As Single
         If (Tempor.n > 0) And (KabDim.Kst <= Tempor.n) And (Tempor.n <= KabDim.Ken) Then
-            Yr = KabDim.Dt(Tempor.n) \ 10000 : Tempor.ss = FNNUM(2000 + Yr)
+            yy = KabDim.Dt(Tempor.n) \ 10000 : Tempor.ss = FNNUM(2000 + yy)
             ' Right("0" & ..., 2) pads month and day to two digits, so 6 becomes "06".
-            Mo = (KabDim.Dt(Tempor.n) - 10000.0! * Yr) \ 100 : Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(Mo), 2)
-            Dy = KabDim.Dt(Tempor.n) - 10000.0! * Yr - 100.0! * Mo : Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(Dy), 2)
+            mm = (KabDim.Dt(Tempor.n) - 10000.0! * yy) \ 100 : Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(mm), 2)
+            dd = KabDim.Dt(Tempor.n) - 10000.0! * yy - 100.0! * mm : Tempor.ss = Tempor.ss & "/" & Microsoft.VisualBasic.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = Tempor.ss : TextBox2.Text = KabDim.St(Tempor.n) : TextBox3.Text = KabDim.Hi(Tempor.n)
             TextBox4.Text = KabDim.Lo(Tempor.n) : TextBox5.Text = KabDim.En(Tempor.n) : TextBox6.Text = KabDim.Dk(Tempor.n)
             ' The first day has no previous close to compare with.
@@ -485,7 +478,7 @@ Public Class DrwShinohara
     ''' Handles the form's own mouse moves. Inside the band dy1..dy0 the x position picks a day.
     ''' Outside it, the left side shows the first day and the rest shows the last day.
     ''' </summary>
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwShinohara_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Tempor.x = e.X : Tempor.y = e.Y
         If (Tempor.dy1 <= Tempor.y) And (Tempor.y <= Tempor.dy0) Then
             If (Tempor.x > Tempor.dx1) Then
