@@ -13,7 +13,7 @@ Public Class DrwSpwave
 
 #Region "　Loadイベント"
 
-    Private Sub PrgSpwave_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwSpwave_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'フォームを、プライマリスクリーンの左上にする
         Me.Left = Screen.PrimaryScreen.Bounds.Left
         Me.Width = Screen.PrimaryScreen.Bounds.Width
@@ -117,7 +117,7 @@ Public Class DrwSpwave
         ' スクロールバー設定
         '-----------------------------------------------------
         HScrollBar1.Left = PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PB2wid
         HScrollBar1.Top = PB1top + 540
 
         '-----------------------------------------------------
@@ -442,7 +442,7 @@ Public Class DrwSpwave
         DrwAxe.Dx = 5
         DrwAxe.Dy = DrwGra.Ys0 - DrwGra.Ys1
 
-        ' These are the hover bounds PictureBox1_MouseMove reads, and they keep the values from
+        ' These are the hover bounds DrwSpwave_MouseMove reads, and they keep the values from
         ' the last draw.
         Tempor.dx0 = DrwGra.Xs0
         Tempor.dx1 = DrwGra.Xs1
@@ -471,12 +471,12 @@ Public Class DrwSpwave
                 Call WLDSCR()
                 g.DrawLine(DrwPen.myWht, DrwGra.Xs, DrwGra.Ys, _
                                             Tempor.t0, Tempor.t1)
-                g.DrawString(CStr(Tempor.Mo0), DrwPen.FntR09, DrwPen.BrBlk, _
+                g.DrawString(Tempor.Mo0, DrwPen.FntR09, DrwPen.BrBlk, _
                                             DrwGra.Xs - 8, Tempor.t1 + 5)
 
                 If Tempor.Yr0 <> Tempor.Yr Then
                     Tempor.Yr0 = Tempor.Yr
-                    g.DrawString(CStr(2000 + Tempor.Yr0), DrwPen.FntR09, DrwPen.BrBlk, _
+                    g.DrawString(2000 + Tempor.Yr0, DrwPen.FntR09, DrwPen.BrBlk, _
                                             DrwGra.Xs - 8, Tempor.t1 + 20)
                 End If
 
@@ -500,9 +500,9 @@ Public Class DrwSpwave
             Tempor.ss = FNNUM(2000 + yy)
             mm = (KabDim.Dt(Tempor.n) - 10000 * yy) \ 100
             ' Right("0" & …, 2) pads month and day to two digits, so 4 becomes "04".
-            Tempor.ss += "/" & Microsoft.VisualBasic.Right("0" & CStr(FNNUM(mm)), 2)
+            Tempor.ss += "/" & Microsoft.VisualBasic.Right("0" & FNNUM(mm), 2)
             dd = KabDim.Dt(Tempor.n) - 10000 * yy - 100 * mm
-            Tempor.ss += "/" & Microsoft.VisualBasic.Right("0" & CStr(FNNUM(dd)), 2)
+            Tempor.ss += "/" & Microsoft.VisualBasic.Right("0" & FNNUM(dd), 2)
             TextBox1.Text = Tempor.ss  '日付
             TextBox2.Text = KabDim.St(Tempor.n)  '始値
             TextBox3.Text = KabDim.Hi(Tempor.n)  '高値
@@ -555,13 +555,13 @@ Public Class DrwSpwave
     End Sub
 #End Region
 
-#Region "PictureBox1_MouseMove"
+#Region "DrwSpwave_MouseMove"
 
     ''' <summary>
     ''' Handles the form's own MouseMove, so coordinates are in the same client pixels the charts
     ''' are drawn in.
     ''' </summary>
-    Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwSpwave_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
 
         Tempor.x = e.X
         Tempor.y = e.Y
@@ -618,7 +618,7 @@ Public Class DrwSpwave
 #End Region
 
 
-#Region "Code7"
+#Region "WSCOEF"
     ' ******基本座標
     Public Sub WSCOEF()
 
@@ -635,7 +635,7 @@ Public Class DrwSpwave
     End Sub
 #End Region
 
-#Region "Code6"
+#Region "WLDSCR"
     '******室内作業座標から画面座標へ変換***************************************
     Public Sub WLDSCR()
 
@@ -748,9 +748,9 @@ Public Class DrwSpwave
 #Region "GraRosoku ローソク足のグラフ"
     Public Sub GraRosoku()
 
-        Dim l0 As Single, l1 As Single, c As Single
+        Dim yStart As Single, yEnd As Single, yLow As Single
         Dim ee As Exception
-        Dim u9 As Single
+        Dim yHigh As Single
         Dim g As System.Drawing.Graphics = Me.CreateGraphics
 
         '-----------------------------------------------------
@@ -802,34 +802,35 @@ Public Class DrwSpwave
 
             DrwGra.Yw = KabDim.St(DrwGra.Xw)
             Call WLDSCR()
-            l0 = DrwGra.Ys
+            yStart = DrwGra.Ys
 
             DrwGra.Yw = KabDim.En(DrwGra.Xw)
             Call WLDSCR()
-            l1 = DrwGra.Ys
+            yEnd = DrwGra.Ys
 
             DrwGra.Yw = KabDim.Hi(DrwGra.Xw)
             Call WLDSCR()
-            u9 = DrwGra.Ys
+            yHigh = DrwGra.Ys
 
             DrwGra.Yw = KabDim.Lo(DrwGra.Xw)
             Call WLDSCR()
-            c = DrwGra.Ys
-            ' Screen Y grows downward. l0 < l1 means the open plots above the close, a falling day
-            ' drawn blue; l0 > l1 is a rising day drawn red. Bodies are 3 px wide, centred on Xs.
-            If l0 < l1 Then
-                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1, l0, 3, l1 - l0)
-                g.DrawLine(Pens.Blue, DrwGra.Xs, u9, DrwGra.Xs, c)
-            ElseIf l0 > l1 Then
-                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1, l1, 3, l0 - l1)
-                g.DrawLine(Pens.Red, DrwGra.Xs, u9, DrwGra.Xs, c)
+            yLow = DrwGra.Ys
+            ' Screen Y grows downward. yStart < yEnd means the open plots above the close, a falling
+            ' day drawn blue; yStart > yEnd is a rising day drawn red. Bodies are 3 px wide, centred
+            ' on Xs.
+            If yStart < yEnd Then
+                g.FillRectangle(Brushes.Blue, DrwGra.Xs - 1, yStart, 3, yEnd - yStart)
+                g.DrawLine(Pens.Blue, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
+            ElseIf yStart > yEnd Then
+                g.FillRectangle(Brushes.Red, DrwGra.Xs - 1, yEnd, 3, yStart - yEnd)
+                g.DrawLine(Pens.Red, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
 
             Else
                 ' When open equals close, only a 3 px tick and the wick are drawn. A failure here
                 ' skips the remaining candles but still draws the circles.
                 Try
-                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1, l0, DrwGra.Xs + 1, l0)
-                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs, u9, DrwGra.Xs, c)
+                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs - 1, yStart, DrwGra.Xs + 1, yStart)
+                    g.DrawLine(Pens.DarkCyan, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
                 Catch ee
                     GoTo ENDSUB
                 End Try
@@ -1244,10 +1245,10 @@ ENDSUB5:
 
         ' Napp advances through the list and wraps to 1 after Nmei. This form stays open behind
         ' the new one.
-        Dim F_Form2 As New Meigara : MeiLst.Napp += 1
+        Dim frm As New Meigara : MeiLst.Napp += 1
         If MeiLst.Napp > MeiLst.Nmei Then MeiLst.Napp = 1
         Beep()
-        F_Form2.Show()
+        frm.Show()
 
     End Sub
 #End Region
@@ -1271,8 +1272,8 @@ ENDSUB5:
 #Region "Button3_Click"
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-        Dim F_Form3 As New mnuTechAnal
-        F_Form3.Show()
+        Dim frm As New mnuTechAnal
+        frm.Show()
 
     End Sub
 #End Region
