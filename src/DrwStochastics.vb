@@ -3,7 +3,7 @@ Public Class DrwStochastics
     Dim Ltr(3, 5) As String
     Dim Ltr1 As String
 
-    Private Sub DrwStocha_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwStochastics_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The form covers the whole primary screen, and PB1 and the controls are then centred
         ' inside it.
         Left = Screen.PrimaryScreen.Bounds.Left
@@ -74,7 +74,7 @@ Public Class DrwStochastics
         Label10.Top = PBsize.PB1top : Label10.Left = PBsize.PB1lft
         Label10.Text = Str(MeiLst.Cod) & " " & MeiLst.Mei
         Label11.Top = 720 : Label11.Left = 600 : Label11.Text = Ltr1
-        HScrollBar1.Left = PBsize.PB1lft + 85 : HScrollBar1.Width = 755 : HScrollBar1.Top = PBsize.PB1top + 540
+        HScrollBar1.Left = PBsize.PB1lft + 85 : HScrollBar1.Width = PBsize.PB2wid : HScrollBar1.Top = PBsize.PB1top + 540
         Tempor.Ylen = 450
         NumGra.Yrat = 3 : NumGra.Zrat = 1 : NumGra.Wrat = 1
         NumGra.Trat = NumGra.Yrat + NumGra.Zrat + NumGra.Wrat
@@ -162,7 +162,7 @@ Public Class DrwStochastics
         ' Rounds span / 20 down to a power of ten, then widens it to 2x or 5x. Example: Min 1234
         ' and Max 1534 give t 15, TIC 10 and t 1.5, so TIC stays 10, Ntv is 50, Fxp is 0, and the
         ' axis becomes 1200 to 1550.
-        DrwAxe.TIC = 10.0# ^ Int(Math.Log(CDbl(Tempor.t)) / Math.Log(10.0#))
+        DrwAxe.TIC = 10.0# ^ Int(Math.Log(Tempor.t) / Math.Log(10.0#))
         Tempor.t = Tempor.t / DrwAxe.TIC
         If Tempor.t >= 5.0# Then
             DrwAxe.TIC = 5.0# * DrwAxe.TIC
@@ -183,7 +183,6 @@ Public Class DrwStochastics
     End Sub
 
     Public Sub DrawEachGraph()
-        Dim g As Graphics = Me.CreateGraphics()
         ' The order matters. XaxSec sets the price panel's screen bounds and the date hit area,
         ' and GraGr1 and GraGr2 each stack below the panel drawn before them.
         GraNam() : GraWhole() : XaxSec() : GraRosoku() : GraGr1() : GraGr2()
@@ -520,7 +519,7 @@ Public Class DrwStochastics
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwStochastics_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Tempor.x = e.X : Tempor.y = e.Y
         If Tempor.dy1 <= Tempor.y And Tempor.y <= Tempor.dy0 Then
             If Tempor.x > Tempor.dx1 Then
