@@ -5,7 +5,7 @@ Public Class DrwVolRatio
     Dim Ltr1 As String
 
 
-    Private Sub DrwVolRat_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DrwVolRatio_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'フォームの位置とサイズを画面と同じに
         Me.Left = Screen.PrimaryScreen.Bounds.Left
@@ -117,7 +117,7 @@ Public Class DrwVolRatio
         Label12.Text = Str(MeiLst.Cod) & " " & MeiLst.Mei
         '
         HScrollBar1.Left = PBsize.PB1lft + 85
-        HScrollBar1.Width = 755
+        HScrollBar1.Width = PBsize.PB2wid
         HScrollBar1.Top = PBsize.PB1top + 540
         '
         'グラフのための準備
@@ -278,16 +278,11 @@ Public Class DrwVolRatio
         '
         DrwAxe.Min = DrwAxe.Ntv * Int(DrwAxe.Min / DrwAxe.Ntv)
         ' Adding 0.9999 makes this a ceiling: 20.9 intervals become 21, and an exact 20 stays 20.
-        DrwAxe.Max = CSng(DrwAxe.Ntv * Int(DrwAxe.Max / DrwAxe.Ntv + 0.9999))
+        DrwAxe.Max = DrwAxe.Ntv * Int(DrwAxe.Max / DrwAxe.Ntv + 0.9999)
         '
     End Sub
 
     Public Sub DrawEachGraph()
-        '
-        Dim dc As Graphics = Me.CreateGraphics
-        Dim P1 As Pen
-        P1 = New Pen(Color.Green)
-        P1.DashStyle = Drawing2D.DashStyle.Dash
         '
         'グラフ関係の文字の描画
         GraNam()
@@ -444,12 +439,9 @@ Public Class DrwVolRatio
         '
     End Sub
     Public Sub GraRosoku()
-        Dim C1 As Pen
-        Dim Sx0 As Single
-        C1 = New Pen(Color.Green)
-        C1.DashStyle = Drawing2D.DashStyle.Dash
-        Dim V1 As Single
-        Dim V2, V3 As Single
+        Dim yStart As Single
+        Dim yEnd As Single
+        Dim yHigh, yLow As Single
         Dim dc As Graphics = Me.CreateGraphics
         '######################################################################
         '---------------------------------------------------------------------
@@ -477,11 +469,8 @@ Public Class DrwVolRatio
         '
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         '株価グラフ：ｙ軸とその目盛
-        V1 = DrwAxe.Ymin + DrwAxe.Yntv
-        V2 = DrwAxe.Ymax
-        V3 = DrwAxe.Yntv
         ' Starts one step above Ymin because the frame drawn at the end covers the bottom line.
-        For DrwGra.Yw = V1 To V2 Step V3
+        For DrwGra.Yw = DrwAxe.Ymin + DrwAxe.Yntv To DrwAxe.Ymax Step DrwAxe.Yntv
             DrwGra.Xw = DrwGra.Xw0
             WLDSCR()
             Tempor.t0 = DrwGra.Xs
@@ -501,31 +490,27 @@ Public Class DrwVolRatio
             'Ｋ
             DrwGra.Yw = KabDim.St(DrwGra.Xw) '始
             WLDSCR()
-            Sx0 = DrwGra.Ys
+            yStart = DrwGra.Ys
             DrwGra.Yw = KabDim.En(DrwGra.Xw) '終
             WLDSCR()
-            V1 = DrwGra.Ys
+            yEnd = DrwGra.Ys
             '
             '高値、安値の両座標の取得
             DrwGra.Yw = KabDim.Hi(DrwGra.Xw) '高
             WLDSCR()
-            V2 = DrwGra.Ys
+            yHigh = DrwGra.Ys
             DrwGra.Yw = KabDim.Lo(DrwGra.Xw) '低
             WLDSCR()
-            V3 = DrwGra.Ys
+            yLow = DrwGra.Ys
             '
-            If Sx0 < V1 Then
+            If yStart < yEnd Then
                 '陽線
-                Dim b5 As SolidBrush
-                b5 = Brushes.Blue
-                dc.FillRectangle(b5, DrwGra.Xs - 1, Sx0, 3, V1 - Sx0)
-                dc.DrawLine(Pens.Blue, DrwGra.Xs, V2, DrwGra.Xs, V3)
-            ElseIf Sx0 > V1 Then
+                dc.FillRectangle(Brushes.Blue, DrwGra.Xs - 1, yStart, 3, yEnd - yStart)
+                dc.DrawLine(Pens.Blue, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
+            ElseIf yStart > yEnd Then
                 '陰線
-                Dim b5 As SolidBrush
-                b5 = Brushes.Red
-                dc.FillRectangle(b5, DrwGra.Xs - 1, V1, 3, Sx0 - V1)
-                dc.DrawLine(Pens.Red, DrwGra.Xs, V2, DrwGra.Xs, V3)
+                dc.FillRectangle(Brushes.Red, DrwGra.Xs - 1, yEnd, 3, yStart - yEnd)
+                dc.DrawLine(Pens.Red, DrwGra.Xs, yHigh, DrwGra.Xs, yLow)
             End If
         Next
 
@@ -790,7 +775,7 @@ Public Class DrwVolRatio
 
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub DrwVolRatio_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         '
         'フォーム上のポイント座標を取得
         '
@@ -841,9 +826,7 @@ Public Class DrwVolRatio
                 s = s + "."
             End If
             Tempor.t = InStr(s, ".")
-            Dim t As Integer
-            t = Len(s) - Tempor.t + 1
-            For Tempor.i = t To Fxp
+            For Tempor.i = Len(s) - Tempor.t + 1 To Fxp
                 s = s + "0"
             Next
         End If
@@ -878,12 +861,12 @@ Public Class DrwVolRatio
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         '銘柄選択リストからの選択会社
         '（基本的には所属する経済団体順）
-        Dim myFlm1 As New Meigara    '銘柄一覧（銘柄選択リストからの選択会社）
+        Dim frm As New Meigara    '銘柄一覧（銘柄選択リストからの選択会社）
         ' Napp wraps back to 1 after the last stock.
         MeiLst.Napp = MeiLst.Napp + 1
         If MeiLst.Napp > MeiLst.Nmei Then MeiLst.Napp = 1
         Beep()
-        myFlm1.Show()    '選択された銘柄を銘柄一覧（銘柄選択リストので選択）
+        frm.Show()    '選択された銘柄を銘柄一覧（銘柄選択リストので選択）
         '
     End Sub
 
@@ -898,15 +881,15 @@ Public Class DrwVolRatio
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         'メニュー
-        Dim Mnu1 As New mnuTechAnal
-        Mnu1.Show()
+        Dim frm As New mnuTechAnal
+        frm.Show()
         '
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         'Ｋ、ＶＲ描画選択
-        Dim d As New SelVolRatio
-        d.Show()
+        Dim frm As New SelVolRatio
+        frm.Show()
     End Sub
 
 
