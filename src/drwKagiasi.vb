@@ -437,10 +437,10 @@ Public Class DrwKagiasi
     End Sub
 
     Private Sub HScrollBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles HScrollBar1.Scroll
-        Dim loc As System.Drawing.Graphics = Me.CreateGraphics
+        Dim g As System.Drawing.Graphics = Me.CreateGraphics
         ' Drawing made through CreateGraphics is not kept by the form, so the old chart is wiped
         ' before redrawing.
-        loc.Clear(System.Drawing.SystemColors.ActiveBorder)
+        g.Clear(System.Drawing.SystemColors.ActiveBorder)
 
         ' The last shown bar is the scroll value less 31, taken down to a multiple of 10 so that
         ' Rst is the 10k + 1 that XaxSec draws from; below Ndsp the first page is used.
@@ -455,7 +455,7 @@ Public Class DrwKagiasi
         DISP_KAB()
     End Sub
 
-    Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub DrwKagiasi_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         x = e.X
         y = e.Y
 
@@ -502,21 +502,21 @@ Public Class DrwKagiasi
     End Function
 
     Private Sub DISP_KAB()
-        Dim x As Single
-        Dim y As Single
-        Dim z As Single
+        Dim dd As Single
+        Dim mm As Single
+        Dim yy As Single
 
         If n > 0 And Rst <= n And n <= Ren Then
             i = jnd(n)
             j = Tno(n)
             t = Dt(Tno(n))
-            ' Dt holds the date as yymmdd: 150317 gives z 15, y 3, x 17 and the text 2015/03/17.
-            z = Dt(Tno(n)) \ 10000
-            ss = FNNUM(2000 + z)
-            y = (Dt(Tno(n)) - 10000 * z) \ 100
-            ss = ss + "/" + Strings.Right("0" & FNNUM(y), 2)
-            x = Dt(Tno(n)) - 10000 * z - 100 * y
-            ss = ss + "/" + Strings.Right("0" & FNNUM(x), 2)
+            ' Dt holds the date as yymmdd: 150317 gives yy 15, mm 3, dd 17 and the text 2015/03/17.
+            yy = Dt(Tno(n)) \ 10000
+            ss = FNNUM(2000 + yy)
+            mm = (Dt(Tno(n)) - 10000 * yy) \ 100
+            ss = ss + "/" + Strings.Right("0" & FNNUM(mm), 2)
+            dd = Dt(Tno(n)) - 10000 * yy - 100 * mm
+            ss = ss + "/" + Strings.Right("0" & FNNUM(dd), 2)
             ' Columns past the last bar on a padded page show dashes but still report the total
             ' bar count.
             If n > Nkgi Then
@@ -551,8 +551,8 @@ Public Class DrwKagiasi
         If Napp > Nmei Then
             Napp = 1
         End If
-        Dim F3 As New Meigara
-        F3.Show()
+        Dim frm As New Meigara
+        frm.Show()
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -560,13 +560,13 @@ Public Class DrwKagiasi
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim F4 As New mnuTechAnal
-        F4.Show()
+        Dim frm As New mnuTechAnal
+        frm.Show()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim F As New SelKagiasi
-        F.Show()
+        Dim frm As New SelKagiasi
+        frm.Show()
     End Sub
 
     Private Sub Label7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label7.Click
