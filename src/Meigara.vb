@@ -51,7 +51,7 @@ Public Class Meigara
             Case 19 : CalPntFig() : frm = New DrwPntFig
             Case 20 : CalRenkou() : frm = New DrwRenkou
             Case 21 : CalShinne() : frm = New DrwShinne
-            Case 22 : CalKagiasi() : frm = New drwKagiasi
+            Case 22 : CalKagiasi() : frm = New DrwKagiasi
         End Select
         ' What a chart draws in its Load, before it is on screen, is lost; its first Paint draws it.
         frm.Show()

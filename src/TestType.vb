@@ -10,7 +10,7 @@ Public Class TestType
     Dim Lbl2top As Integer
     Dim Lbl2hgt As Integer
 
-    Private Sub TempTemp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub TestType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '******************************************************
         '  ウィンドウの位置やサイズに関する設定
         '******************************************************
@@ -124,9 +124,9 @@ Public Class TestType
 
         TIT = Tit0 & Tit1 & "，指標：" & ss
 
-        Dim HOU As New Meigara
+        Dim frm As New Meigara
 
-        HOU.Show()
+        frm.Show()
     End Sub
 
     ''' <summary>
@@ -137,14 +137,14 @@ Public Class TestType
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim HOU As New mnuTechAnal
+        Dim frm As New mnuTechAnal
 
-        HOU.Show()
+        frm.Show()
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim FG As New SelPntFig
+        Dim frm As New SelPntFig
 
-        FG.Show()
+        frm.Show()
     End Sub
 End Class
